@@ -1,0 +1,4 @@
+Partial Class Optionen
+    Inherits System.Windows.Forms.Form
+
+End Class
