@@ -24,7 +24,7 @@ Imports Google.Apis.Sheets.v4
 Imports Google.Apis.Sheets.v4.Data
 
 Partial Public Class Ribbon2
-    Private Sub AngebviaGoogleDrive_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub Savebutnosend()
 
         ' All four conditions must hold: the login flag reads "true" in any letter case, user name
         ' and email are stored, and the client secret file exists under the local profile.

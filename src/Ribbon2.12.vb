@@ -7,7 +7,7 @@ Imports Microsoft.Office.Tools.Ribbon
 Partial Public Class Ribbon2
     Inherits RibbonBase
 
-    Private Sub Button3_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub Button3_Click(sender As Object, e As RibbonControlEventArgs) Handles Button3.Click
         Dim GoogleDriveFolder As String = ""
         Dim _Mailadresse As String = Nothing
         Dim str_Language As String = Nothing
@@ -446,7 +446,7 @@ Partial Public Class Ribbon2
             For Each files As String In System.IO.Directory.GetFiles(TempDirPDFFiles & _MailEmpfaenger)
                 ' The +1 skips the backslash, so "…\x\Angebot.pdf" gives "Angebot.pdf".
                 NewfileName = Mid(files, InStrRev(files, "\", , CompareMethod.Text) + 1, 1000)
-                Task.Run(Function() Google_Drive_UploadfileAsync(files, NewfileName)).GetAwaiter().GetResult()
+                Task.Run(Function() UploadFileAsync(files, NewfileName, GoogleDrive_x_kundenmail)).GetAwaiter().GetResult()
                 AnzahlangehaengterDateien = AnzahlangehaengterDateien + 1
                 frm.Label2.Text = "Füge Anlage " & NewfileName & " hinzu."
                 frm.Refresh()
@@ -484,4 +484,33 @@ Partial Public Class Ribbon2
         ' it.
         RestoreProducts()
     End Sub
+
+    ''' <summary>
+    ''' Saves the Gmail draft of the given thread again with its own message once the collected files
+    ''' are uploaded: users.drafts.list finds it, users.drafts.get (format raw) reads it and
+    ''' users.drafts.update stores it.
+    ''' </summary>
+    Private Async Function Google_UpdateDraftAsync(ThreadId As String) As Task
+        Try
+            If GetAuth_DoGoogleAuthorization() = "error" Then
+                MsgBox("Fehler exit")
+                Exit Function
+            End If
+            Dim DraftsUrl As String = "https://www.googleapis.com/gmail/v1/users/" & GetSetting("2Print", "GoogleAuth", "UserEmail", "") & "/drafts"
+            Using client As New System.Net.Http.HttpClient
+                client.DefaultRequestHeaders.Add("Authorization", GetAuth_DoGoogleAuthorization())
+                Dim Drafts As JObject = JObject.Parse(Await client.GetStringAsync(DraftsUrl))
+                For Each Draft As JToken In If(Drafts("drafts"), New JArray())
+                    If CStr(Draft("message")("threadId")) = ThreadId Then
+                        Dim RawDraft As JObject = JObject.Parse(Await client.GetStringAsync(DraftsUrl & "/" & CStr(Draft("id")) & "?format=raw"))
+                        Dim Update As New JObject(New JProperty("id", RawDraft("id")), New JProperty("message", New JObject(New JProperty("raw", RawDraft("message")("raw")), New JProperty("threadId", ThreadId))))
+                        Dim Response = Await client.PutAsync(DraftsUrl & "/" & CStr(Draft("id")), New System.Net.Http.StringContent(Update.ToString(), System.Text.Encoding.UTF8, "application/json"))
+                        Response.EnsureSuccessStatusCode()
+                    End If
+                Next
+            End Using
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Function
 End Class

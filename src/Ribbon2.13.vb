@@ -21,7 +21,7 @@ Partial Public Class Ribbon2
     '*********************************************************
     '***************** SETZTEN NEUE FILE IDs *****************
     '*********************************************************
-    Private Sub GetJoskoProduct_GoogleDriveFileIDstr()
+    Private Sub GetDalvavanProduct_GoogleDriveFileIDstr()
 
         Dim JosKo_GoogleDriveFolderID As String = "1qmUNPv3ai-7ZXHJ2mkifTdTcP0oqhF-U"
         Dim VET_GoogleFileIDstr As String = ""
@@ -508,7 +508,7 @@ Err_:
         Resume Ende_
     End Function
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles Button2.Click
         ' GetObject attaches to an already running Word instance rather than starting a new one.
         Dim MyWApplication As Microsoft.Office.Interop.Word.Application = GetObject(Class:="Word.Application")
         Dim Content As String = ""

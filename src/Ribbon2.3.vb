@@ -28,7 +28,7 @@ Partial Public Class Ribbon2
     ''' administrator rights. Several branches leave early with Exit Sub, so later checks are
     ''' skipped.
     ''' </summary>
-    Private Sub Ribbon2_Load(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonUIEventArgs)
+    Private Sub Ribbon2_Load(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonUIEventArgs) Handles MyBase.Load
         Dim frm_Optionen As New Optionen
         Try
             Dim CommonProgramFilesPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles)

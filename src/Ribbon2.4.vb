@@ -12,7 +12,7 @@ Partial Public Class Ribbon2
     ''' <summary>
     ''' Any error shows its message and leaves through L0, so the dialog never takes Word down.
     ''' </summary>
-    Private Sub P2PrintOptionen_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+    Private Sub enterOptions()
         On Error GoTo L1
 
         Dim myTypeOptionen As New Optionen
@@ -41,7 +41,7 @@ L1:
 
     End Sub
 
-    Private Sub PDF_Click(ByVal sender As Object, ByVal e As RibbonControlEventArgs)
+    Private Sub Save_and_MakePDF()
 
         ' Both paths are checked before exporting, so nothing is written when the background or
         ' the output folder is missing.

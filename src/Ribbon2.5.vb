@@ -11,7 +11,7 @@ Partial Public Class Ribbon2
     ''' draft in Gmail or Outlook with that PDF attached. It can also create a follow-up reminder.
     ''' Every early exit closes the progress form.
     ''' </summary>
-    Private Sub PDFMail_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub sendmail()
         Dim KundenMailAdressen As String = vbNullString
         Dim WordSelection As String = vbNullString
         Dim UserSelectionDate As Date = Nothing
@@ -448,9 +448,9 @@ Partial Public Class Ribbon2
 
     ''' <summary>
     ''' ErrReason 1 is running as administrator, 2 is the missing SaveAsPDF add-in, and 3 is both.
-    ''' Any other value shows nothing.
+    ''' Any other value shows the fixed admin-mode text.
     ''' </summary>
-    Private Sub DeaktInfo_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub DeaktInfo_Click(sender As Object, e As RibbonControlEventArgs) Handles DeaktInfo.Click
         If ErrReason = 1 Then
             MessageBox.Show("2Print Meldung:" & vbCr & vbCr & "Microsoft Office Word wird mit Administratorrechten ausgeführt und lädt daher die falschen Benutzereinstellungen, das bedeutet, dass es eventuell nicht möglich ist auf Netzwerklaufwerke oder Netzwerkpfade zuzugreifen. Microsoft Office Word oder das Programm welches diese Microsoft Office Word Instanz öffnet, darf nicht mit Administratorrechten ausgeführt werden!", "2Print: Stopp", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         ElseIf ErrReason = 2 Then
@@ -458,12 +458,9 @@ Partial Public Class Ribbon2
         ElseIf ErrReason = 3 Then
             MessageBox.Show("2Print Meldung:" & vbCr & vbCr & "Microsoft Office Word wird mit Administratorrechten ausgeführt und lädt daher die falschen Benutzereinstellungen, das bedeutet, dass es eventuell nicht möglich ist auf Netzwerklaufwerke oder Netzwerkpfade zuzugreifen. Microsoft Office Word oder das Programm welches diese Microsoft Office Word Instanz öffnet, darf nicht mit Administratorrechten ausgeführt werden!" & vbCr & vbCr & "Das benötigte AddIn 'SaveAsPDF' ist nicht installiert! Bitte installieren Sie dieses um diese Funktion nützen zu können.", "2Print: Stopp", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         Else
+            DeaktInfoAdminMode(sender, e)
 
         End If
     End Sub
 
-
-    Private Sub Info_Click(sender As Object, e As RibbonControlEventArgs)
-        Process.Start("http://www.calnemex.example/php/2print.php")
-    End Sub
 End Class

@@ -7,7 +7,7 @@ Imports Microsoft.Office.Interop
 Partial Public Class Ribbon2
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
-    Private Sub Button4_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub createPDFmail()
 
         Dim A2PPath As String = System.IO.Path.GetTempPath
         Dim sMail As String

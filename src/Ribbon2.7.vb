@@ -11,7 +11,7 @@ Imports System.Net.Mail
 Partial Public Class Ribbon2
     Inherits RibbonBase
 
-    Private Sub Button5_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub sendcollectmail()
         '###############################
         '#########Get Temp path#########
         Dim PathTemp As String = System.IO.Path.GetTempPath

@@ -13,7 +13,7 @@ Imports Newtonsoft.Json.Linq
 Partial Public Class Ribbon2
     Inherits RibbonBase
 
-    Private Sub Button1_Click(sender As Object, e As RibbonControlEventArgs)
+    Private Sub Button1_Click(sender As Object, e As RibbonControlEventArgs) Handles Button1.Click
         Dim DateTo As Date
         Dim Temp As String = vbNullString
         Dim SelTextGesamt As String = vbNullString
@@ -84,24 +84,6 @@ Partial Public Class Ribbon2
         lowOutputStream = lowObjMsg.BodyPart.GetEncodedContentStream
         QuotedPrintableEncode = lowOutputStream.ReadText
     End Function
-    Public Function AddSeconds(ByVal d As Date, ByVal n As Long) As Date
-        ' A negative n moves the date back by that many seconds.
-        AddSeconds = DateAdd("s", n, d)
-    End Function
-    Public Function IsExpired() As Boolean
-        On Error GoTo Err1
-
-        ' True only once the stored expiry lies more than 60 seconds in the past. If the setting
-        ' is missing or not a date, CDate raises and the handler returns False, so no refresh is
-        ' attempted.
-        Return AddSeconds(Now, -60) > CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))
-
-Exit1:
-        Exit Function
-Err1:
-        IsExpired = False
-        Resume Exit1
-    End Function
     ''' <summary>
     ''' Always returns an empty string. When "Angebot-Nr.:" is absent, Mid gets length -1 and
     ''' raises, and the handler also returns an empty string.
@@ -119,104 +101,6 @@ Exit1:
         Exit Function
 Err1:
         GetContactData = ""
-        Resume Exit1
-    End Function
-    Public Function GetAuth_DoGoogleAuthorization() As String
-
-        On Error GoTo Err1
-        ' A refresh happens only when IsExpired is True. Otherwise the stored token_type, a space
-        ' and the stored access_token are returned unchanged.
-        If IsExpired() Then
-
-            '-------Get Client Secrets-------
-            Dim ClientSecret64 As String
-            Dim ClientSecretJSONfile As String
-            ' The client secret JSON must sit in this fixed file under the user's local AppData.
-            ' Its "installed" section supplies client_id and client_secret.
-            ClientSecretJSONfile = Environment.GetFolderPath(System.Environment.SpecialFolder.UserProfile) + "\AppData\Local\Calnemex_Christian\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"
-            ClientSecret64 = My.Computer.FileSystem.ReadAllText(ClientSecretJSONfile)
-
-            'Setting Variables...
-
-            Dim JObject1 As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(ClientSecret64)
-
-            Dim ClientID As String = CStr(JObject1.Item("installed").Item("client_id"))
-
-            Dim ClientSecret As String = CStr(JObject1.Item("installed").Item("client_secret"))
-
-            'GetAuth
-
-            Dim GetAuth_refresh_token As String
-            ' If the refresh token is empty, the token endpoint rejects the request, and the
-            ' function returns "error".
-            GetAuth_refresh_token = GetSetting("2Print", "GoogleAuth", "refresh_token", "")
-
-            Dim Request As System.Net.WebRequest
-            Dim Response As System.Net.WebResponse
-            Dim DataStream As System.IO.Stream
-            Dim Dataindex As Byte()
-            Dim StreamReader As System.IO.StreamReader
-            Dim GetAuth_json As String
-            Dim GetAuth_access_token As String
-            Dim GetAuth_expires_in As String
-            Dim GetAuth_scope As String
-            Dim GetAuth_token_type As String
-            Dim GetAuth_id_token As String
-
-            'Create new Request
-            Request = System.Net.WebRequest.Create("https://www.googleapis.com/oauth2/v4/token")
-            Dim PostStr As String = "client_id=" + ClientID + "&client_secret=" + ClientSecret + "&refresh_token=" + GetAuth_refresh_token + "&grant_type=refresh_token"
-            Dataindex = System.Text.Encoding.UTF8.GetBytes(PostStr)
-
-            'Set Request properties
-            Request.Method = "POST"
-            Request.ContentType = "application/x-www-form-urlencoded"
-            Request.ContentLength = Dataindex.Length
-
-            DataStream = Request.GetRequestStream()
-            DataStream.Write(Dataindex, 0, Dataindex.Length)
-            DataStream.Close()
-
-            ' A non-success HTTP status raises a WebException here, which ends in "error".
-            Response = Request.GetResponse()
-            DataStream = Response.GetResponseStream()
-
-            StreamReader = New System.IO.StreamReader(DataStream)
-            Dim responseFromServer As String = StreamReader.ReadToEnd()
-
-            Dim JObject2 As Newtonsoft.Json.Linq.JObject = Newtonsoft.Json.Linq.JObject.Parse(responseFromServer)
-            'Get Auth
-            GetAuth_access_token = JObject2.Item("access_token")
-            GetAuth_expires_in = JObject2.Item("expires_in")
-            GetAuth_scope = JObject2.Item("scope")
-            GetAuth_token_type = JObject2.Item("token_type")
-            GetAuth_id_token = JObject2.Item("id_token")
-
-
-            'Save to Registry
-            SaveSetting("2Print", "GoogleAuth", "access_token", GetAuth_access_token)
-            SaveSetting("2Print", "GoogleAuth", "token_type", GetAuth_token_type)
-            SaveSetting("2Print", "GoogleAuth", "expires_in", GetAuth_expires_in)
-            ' The expiry is stored as date text in the current culture, and IsExpired reads it
-            ' back with CDate, so both must run under the same culture. With expires_in 3600 this
-            ' stores now plus one hour.
-            SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(AddSeconds(Now, GetAuth_expires_in)))
-            SaveSetting("2Print", "GoogleAuth", "scope", GetAuth_scope)
-            SaveSetting("2Print", "GoogleAuth", "id_token", GetAuth_id_token)
-            StreamReader.Close()
-            DataStream.Close()
-            Response.Close()
-            GetAuth_DoGoogleAuthorization = GetAuth_token_type & " " & GetAuth_access_token
-            Exit Function
-        End If
-        GetAuth_DoGoogleAuthorization = GetSetting("2Print", "GoogleAuth", "token_type", "") & " " & GetSetting("2Print", "GoogleAuth", "access_token", "")
-
-Exit1:
-        Exit Function
-Err1:
-        ' Every failure collapses to the literal "error", and callers compare against exactly that
-        ' string.
-        GetAuth_DoGoogleAuthorization = "error"
         Resume Exit1
     End Function
     ''' <summary>
