@@ -66,7 +66,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
         Public ReadOnly Property Name As String
         Public ReadOnly Property Characters As Characters
-        Friend ReadOnly Property Content As String
+        Public ReadOnly Property Content As String
 
         Public Sub ExportAsFixedFormat(OutputFileName As String, ExportFormat As WdExportFormat,
                                        Optional OpenAfterExport As Boolean = False,

@@ -1,0 +1,107 @@
+Imports System.Reflection
+Imports Microsoft.Office.Tools.Ribbon
+
+''' <summary>
+''' What the tests share: a clean 2Print setup on this machine, the ribbon as the Word stand-in starts it,
+''' and answers for the modal boxes and dialogs that a job shows.
+''' </summary>
+Public Module Desktop
+
+    Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "2print-tests")
+    Public ReadOnly SystemDrive As String = Path.Combine(Root, "c")
+    Public ReadOnly OutlookFolder As String = Path.Combine(Root, "outlook")
+    Public ReadOnly BrowserLog As String = Path.Combine(Root, "browser.log")
+    Public ReadOnly DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+    Public ReadOnly Sample As String = Path.Combine(DataFolder, "Angebot_4711.txt")
+
+    Private ReadOnly answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+    Public ReadOnly Seen As New List(Of String)
+    Private WithEvents watcher As Timer
+
+    ''' <summary>A machine where 2Print never ran: no settings, no output, no mails.</summary>
+    Public Sub CleanMachine()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-AT")
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            DeleteSetting("2Print")
+        Catch ex As ArgumentException
+        End Try
+        If Directory.Exists(Root) Then Directory.Delete(Root, True)
+        Directory.CreateDirectory(Path.Combine(SystemDrive, "2Print"))
+        File.Copy(Path.Combine(DataFolder, "DALVAVANBriefkopfNEU.jpg"), Path.Combine(SystemDrive, "2Print", "DALVAVANBriefkopfNEU.jpg"))
+        Environment.SetEnvironmentVariable("SYSTEMDRIVE", SystemDrive)
+        Environment.SetEnvironmentVariable("OUTLOOK_STUB_DIR", OutlookFolder)
+        Environment.SetEnvironmentVariable("BROWSER_LOG", BrowserLog)
+        Environment.SetEnvironmentVariable("BROWSER", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "browser")))
+        answers.Clear()
+        Seen.Clear()
+    End Sub
+
+    ''' <summary>Starts Word on the document with the 2Print ribbon, as the Word stand-in does.</summary>
+    Public Function StartWord(Optional document As String = Nothing) As RibbonBase
+        Return WordStandIn.WordHost.Start(If(document, Sample))(0)
+    End Function
+
+    ''' <summary>The first start, with its welcome box and options dialog answered.</summary>
+    Public Function InstalledWord(Optional document As String = Nothing) As RibbonBase
+        Answer("Willkommen", "OK")
+        Answer(Function(f) TypeOf f Is _2Print.Optionen, Sub(f) f.Close())
+        StartWord(document)
+        Answer("Administratorrechten", "Yes")
+        Return StartWord(document)
+    End Function
+
+    Public Function Button(ribbon As RibbonBase, name As String) As RibbonButton
+        Return ribbon.Tabs.SelectMany(Function(t) t.Groups).SelectMany(Function(g) g.Items).OfType(Of RibbonButton)().Single(Function(b) b.Name = name)
+    End Function
+
+    Public Function Field(Of T)(owner As Object, name As String) As T
+        Return CType(owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), T)
+    End Function
+
+    Public Function Invoke(owner As Object, name As String, ParamArray args As Object()) As Object
+        Return owner.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(owner, args)
+    End Function
+
+    ''' <summary>Answers the next message box whose text contains the words by clicking the button.</summary>
+    Public Sub Answer(words As String, buttonText As String)
+        Answer(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso BoxText(f).Contains(words),
+               Sub(f) f.Controls.OfType(Of System.Windows.Forms.Button)().First(Function(b) b.Text = buttonText).PerformClick())
+    End Sub
+
+    ''' <summary>Answers the next form that fits with the action, once.</summary>
+    Public Sub Answer(fits As Func(Of Form, Boolean), act As Action(Of Form))
+        answers.Add(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(fits, act))
+        If watcher Is Nothing Then
+            watcher = New Timer With {.Interval = 50}
+            watcher.Start()
+        End If
+    End Sub
+
+    Public ReadOnly Property Unanswered As Integer
+        Get
+            Return answers.Count
+        End Get
+    End Property
+
+    Private Function BoxText(form As Form) As String
+        Dim field = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(field Is Nothing, form.Text, CStr(field.GetValue(form)))
+    End Function
+
+    Private Sub Watch() Handles watcher.Tick
+        For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not open.Visible Then Continue For
+            Dim answer = answers.FirstOrDefault(Function(a) a.Key(open))
+            If answer.Key Is Nothing Then
+                If open.GetType().Name = "MessageBoxForm" AndAlso Not Seen.Contains(BoxText(open)) Then Seen.Add(BoxText(open))
+                Continue For
+            End If
+            answers.Remove(answer)
+            If open.GetType().Name = "MessageBoxForm" Then Seen.Add(BoxText(open))
+            answer.Value.Invoke(open)
+            Exit For
+        Next
+    End Sub
+
+End Module
