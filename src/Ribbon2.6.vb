@@ -41,7 +41,7 @@ Partial Public Class Ribbon2
             wordApp.Selection.End = LenghWordSelection1
             Dim myText As String = wordApp.Selection.Text.ToString
 
-            Dim Condition_Warning As Double
+            Dim Condition_Warning As String
 
             Condition_Warning = GetPriceConditions(myText)
             If ConditionsWarning(Condition_Warning) = True Then

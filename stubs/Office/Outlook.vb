@@ -52,10 +52,11 @@ Namespace Microsoft.Office.Interop.Outlook
         End Sub
     End Class
 
+    ''' <summary>A new appointment starts at the next half hour and lasts 30 minutes, as in Outlook.</summary>
     Public Class AppointmentItem
         Public Property Subject As String
-        Public Property Start As Date
-        Public Property [End] As Date
+        Public Property Start As Date = Date.Today.AddMinutes(Math.Ceiling(DateTime.Now.TimeOfDay.TotalMinutes / 30) * 30)
+        Public Property [End] As Date = Start.AddMinutes(30)
         Public Property Body As String
         Public Property Categories As String
         Public Property ReminderMinutesBeforeStart As Integer

@@ -1,6 +1,8 @@
 Imports System.Reflection
 Imports Microsoft.Office.Tools.Ribbon
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What the tests share: a clean 2Print setup on this machine, the ribbon as the Word stand-in starts it,
 ''' and answers for the modal boxes and dialogs that a job shows.
@@ -12,10 +14,12 @@ Public Module Desktop
     Public ReadOnly OutlookFolder As String = Path.Combine(Root, "outlook")
     Public ReadOnly BrowserLog As String = Path.Combine(Root, "browser.log")
     Public ReadOnly DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
+    Public ReadOnly Prepared As String = Path.Combine(Path.GetTempPath(), "max.mustermann@kunde.at")
     Public ReadOnly Sample As String = Path.Combine(DataFolder, "Angebot_4711.txt")
 
     Private ReadOnly answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Public ReadOnly Seen As New List(Of String)
+    Private ReadOnly waiting As New Dictionary(Of Form, Date)
     Private WithEvents watcher As Timer
 
     ''' <summary>A machine where 2Print never ran: no settings, no output, no mails.</summary>
@@ -24,9 +28,11 @@ Public Module Desktop
         Globalization.CultureInfo.DefaultThreadCurrentCulture = Threading.Thread.CurrentThread.CurrentCulture
         Try
             DeleteSetting("2Print")
-        Catch ex As ArgumentException
+        Catch ex As Exception
         End Try
-        If Directory.Exists(Root) Then Directory.Delete(Root, True)
+        For Each folder As String In {Root, Prepared}
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Next
         Directory.CreateDirectory(Path.Combine(SystemDrive, "2Print"))
         File.Copy(Path.Combine(DataFolder, "DALVAVANBriefkopfNEU.jpg"), Path.Combine(SystemDrive, "2Print", "DALVAVANBriefkopfNEU.jpg"))
         Environment.SetEnvironmentVariable("SYSTEMDRIVE", SystemDrive)
@@ -48,7 +54,26 @@ Public Module Desktop
         Answer(Function(f) TypeOf f Is _2Print.Optionen, Sub(f) f.Close())
         StartWord(document)
         Answer("Administratorrechten", "Yes")
-        Return StartWord(document)
+        Dim ribbon As RibbonBase = StartWord(document)
+        Seen.Clear()
+        Return ribbon
+    End Function
+
+    ''' <summary>What the browser stand-in was handed, once xdg-open has passed the target on.</summary>
+    Public Function Opened(target As String) As String
+        Dim log As String = ""
+        For i As Integer = 1 To 100
+            If File.Exists(BrowserLog) Then log = File.ReadAllText(BrowserLog)
+            If log.Contains(target) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Return log
+    End Function
+
+    ''' <summary>The items the Outlook stand-in wrote, oldest first.</summary>
+    Public Function OutlookItems(kind As String) As String()
+        If Not Directory.Exists(OutlookFolder) Then Return {}
+        Return Directory.GetFiles(OutlookFolder, kind & "-*.txt").OrderBy(Function(f) f).Select(Function(f) File.ReadAllText(f)).ToArray()
     End Function
 
     Public Function Button(ribbon As RibbonBase, name As String) As RibbonButton
@@ -94,11 +119,17 @@ Public Module Desktop
             If Not open.Visible Then Continue For
             Dim answer = answers.FirstOrDefault(Function(a) a.Key(open))
             If answer.Key Is Nothing Then
-                If open.GetType().Name = "MessageBoxForm" AndAlso Not Seen.Contains(BoxText(open)) Then Seen.Add(BoxText(open))
+                ' A box that no test expects is recorded and, after a while, closed so that the test goes on.
+                If open.GetType().Name <> "MessageBoxForm" Then Continue For
+                If Not waiting.ContainsKey(open) Then
+                    waiting(open) = Now
+                    Seen.Add(BoxText(open))
+                ElseIf Now - waiting(open) > TimeSpan.FromSeconds(3) Then
+                    open.Controls.OfType(Of System.Windows.Forms.Button)().Last().PerformClick()
+                End If
                 Continue For
             End If
             answers.Remove(answer)
-            If open.GetType().Name = "MessageBoxForm" Then Seen.Add(BoxText(open))
             answer.Value.Invoke(open)
             Exit For
         Next

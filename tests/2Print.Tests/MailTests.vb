@@ -1,0 +1,50 @@
+Public Class MailTests
+
+    <Fact>
+    Public Sub MailButtonDisplaysTheOutlookMailWithTheBackgroundPdf()
+        CleanMachine()
+        Dim template As String = Path.Combine(Root, "angebot.html")
+        File.WriteAllText(template, "<html><body><p>XXXNAMEXXX XXXPHONEXXX XXXEMAILXXX</p><p>XXXUSERNAMEXXX XXXMOBILTELEFONXXX</p></body></html>")
+        Dim ribbon = InstalledWord()
+        SaveSetting("2Print", "PDF", "Angebot_HTML_body", template)
+        SaveSetting("2Print", "PDF", "OutlookTask", 1)
+        Invoke(ribbon, "LoadUserSettings")
+        Button(ribbon, "PDFMail").PerformClick()
+        Assert.Empty(Seen)
+        Dim mail As String = OutlookItems("mail").Single()
+        Assert.Contains("To: max.mustermann@kunde.at;" & vbLf, mail)
+        Assert.Contains("Subject: Angebot Projekt MM-4711/Upd001" & vbLf, mail)
+        Assert.Contains("Categories: DALVAVAN_Angebote", mail)
+        Assert.Contains("DeferredDeliveryTime: 2026-12-10", mail)
+        Assert.Contains("PDF_Ausgabe\Angebot_4711.txtBG.pdf", mail)
+        Assert.Contains("<body><p>Sehr geehrter Herr Mustermann!</p><p>Maria Posch 0664/9876543 mp@lorvitia.at</p><p>Vorname Nachname +43 (0) 1234 / 56789 111</p>", mail)
+        Assert.Contains("Subject: Angebot_4711.txt nach-telefonieren.", OutlookItems("appointment").Single())
+        Assert.Equal({"Angebot_4711.txtBG.pdf"}, Directory.GetFiles(Path.Combine(SystemDrive, "2Print", "PDF_Ausgabe")).Select(Function(f) Path.GetFileName(f)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub PreparedDocumentsGoOutInOneOutlookMail()
+        CleanMachine()
+        Dim ribbon = InstalledWord()
+        SaveSetting("2Print", "PDF", "OutlookTask", 1)
+        Invoke(ribbon, "LoadUserSettings")
+        Answer("Für den Versand vorbereitet!", "OK")
+        Button(ribbon, "Button4").PerformClick()
+        Assert.True(File.Exists(Path.Combine(prepared, "Angebot_4711.txtBG.pdf")))
+        Dim info = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(prepared, "2PrintAddInfo.json")))
+        Assert.Equal(True, CBool(info("JOSKO_Products")("Opal")))
+        Assert.Equal(True, CBool(info("JOSKO_Products")("VET")))
+        Assert.Equal(False, CBool(info("JOSKO_Products")("Rubin")))
+        File.Copy(Path.Combine(prepared, "Angebot_4711.txtBG.pdf"), Path.Combine(prepared, "Angebot_4700.txtBG.pdf"))
+        Button(ribbon, "Button5").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+        Dim mail As String = OutlookItems("mail").Single()
+        Assert.Contains("Subject: Angebot Projekt MM-4711/Upd001" & vbLf, mail)
+        Assert.Contains("Attachment: " & Path.Combine(prepared, "Angebot_4700.txtBG.pdf"), mail)
+        Assert.DoesNotContain("2PrintAddInfo.json", mail)
+        Assert.Contains("Start: 2026-12-22 09:00:00", OutlookItems("appointment").Single())
+        Assert.False(Directory.Exists(prepared))
+    End Sub
+
+End Class
