@@ -41,6 +41,9 @@ Public Module Desktop
         Environment.SetEnvironmentVariable("BROWSER", Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "browser")))
         answers.Clear()
         Seen.Clear()
+        ' Each test answers from its own thread's message loop.
+        If watcher IsNot Nothing Then watcher.Dispose()
+        watcher = Nothing
     End Sub
 
     ''' <summary>Starts Word on the document with the 2Print ribbon, as the Word stand-in does.</summary>
@@ -82,6 +85,11 @@ Public Module Desktop
 
     Public Function Field(Of T)(owner As Object, name As String) As T
         Return CType(owner.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), T)
+    End Function
+
+    ''' <summary>A control of the options dialog by its name.</summary>
+    Public Function Control(Of T As Control)(form As Form, name As String) As T
+        Return CType(form.Controls.Find(name, True).Single(), T)
     End Function
 
     Public Function Invoke(owner As Object, name As String, ParamArray args As Object()) As Object
