@@ -129,6 +129,7 @@ L1:
         Dim widthPadding As Single
         Dim heightPadding As Single
         Dim numberOfPages As Integer = 0
+        Dim outputStream As FileStream = Nothing
 
         Try
 
@@ -136,8 +137,10 @@ L1:
             ' Placement is computed from page 1 only, and every other page reuses it. A rotated
             ' page reports swapped width and height.
             pageRectangle = pdfReader.GetPageSizeWithRotation(1)
-            ' FileMode.Create replaces an existing output file of the same name.
-            pdfStamper = New iTextSharp.text.pdf.PdfStamper(pdfReader, New FileStream(outputFile, FileMode.Create))
+            ' FileMode.Create replaces an existing output file of the same name. iTextSharp.LGPLv2.Core
+            ' leaves the stream open when the stamper closes, so it is closed here.
+            outputStream = New FileStream(outputFile, FileMode.Create)
+            pdfStamper = New iTextSharp.text.pdf.PdfStamper(pdfReader, outputStream)
             image = iTextSharp.text.Image.GetInstance(watermarkImage)
 
             ' The image is only shrunk, never enlarged. A 1190×1684 image on a 595×842 page is
@@ -163,6 +166,7 @@ L1:
             Next
 
             pdfStamper.Close()
+            outputStream.Close()
             pdfReader.Close()
 
         Catch ex As Exception

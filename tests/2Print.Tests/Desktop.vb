@@ -79,6 +79,13 @@ Public Module Desktop
         Return Directory.GetFiles(OutlookFolder, kind & "-*.txt").OrderBy(Function(f) f).Select(Function(f) File.ReadAllText(f)).ToArray()
     End Function
 
+    ''' <summary>Another document: the sample offer with some of its text replaced.</summary>
+    Public Function Document(name As String, replace As String, [with] As String) As String
+        Dim file As String = Path.Combine(Root, name)
+        IO.File.WriteAllText(file, IO.File.ReadAllText(Sample).Replace(replace, [with]))
+        Return file
+    End Function
+
     Public Function Button(ribbon As RibbonBase, name As String) As RibbonButton
         Return ribbon.Tabs.SelectMany(Function(t) t.Groups).SelectMany(Function(g) g.Items).OfType(Of RibbonButton)().Single(Function(b) b.Name = name)
     End Function
@@ -127,13 +134,14 @@ Public Module Desktop
             If Not open.Visible Then Continue For
             Dim answer = answers.FirstOrDefault(Function(a) a.Key(open))
             If answer.Key Is Nothing Then
-                ' A box that no test expects is recorded and, after a while, closed so that the test goes on.
-                If open.GetType().Name <> "MessageBoxForm" Then Continue For
+                ' A modal box or dialog that no test expects is recorded and, after a while, closed so that
+                ' the test goes on and fails.
+                If Not open.Modal Then Continue For
                 If Not waiting.ContainsKey(open) Then
                     waiting(open) = Now
-                    Seen.Add(BoxText(open))
+                    Seen.Add(If(open.GetType().Name = "MessageBoxForm", BoxText(open), open.GetType().Name))
                 ElseIf Now - waiting(open) > TimeSpan.FromSeconds(3) Then
-                    open.Controls.OfType(Of System.Windows.Forms.Button)().Last().PerformClick()
+                    open.Close()
                 End If
                 Continue For
             End If

@@ -47,4 +47,35 @@ Public Class MailTests
         Assert.False(Directory.Exists(prepared))
     End Sub
 
+    <Fact>
+    Public Sub MailStopsWithoutCustomerAddressesOrWhenTheDiscountIsDeclined()
+        CleanMachine()
+        Dim ribbon = InstalledWord(Document("Intern.txt", "max.mustermann@kunde.at", "cd@lorvitia.at"))
+        Answer("2Print konnte keine Kunden-Mailadressen ermitteln!", "OK")
+        Button(ribbon, "PDFMail").PerformClick()
+        ribbon = StartWord()
+        SaveSetting("2Print", "PDF", "MaxRabatt", 25)
+        Invoke(ribbon, "LoadUserSettings")
+        Answer("Der maximale Rabatt wurde überschritten", "No")
+        Button(ribbon, "PDFMail").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+        Assert.Empty(OutlookItems("mail"))
+    End Sub
+
+    <Fact>
+    Public Sub PreparingASecondDocumentMergesItsProducts()
+        CleanMachine()
+        Dim ribbon = InstalledWord()
+        Answer("Für den Versand vorbereitet!", "OK")
+        Button(ribbon, "Button4").PerformClick()
+        ribbon = StartWord(Document("Angebot_4712.txt", "Opal - Fenster", "Rubin 78 - Fenster"))
+        Answer("Für den Versand vorbereitet!", "OK")
+        Button(ribbon, "Button4").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.True(File.Exists(Path.Combine(Prepared, "Angebot_4712.txtBG.pdf")))
+        Dim products = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(Prepared, "2PrintAddInfo.json")))("JOSKO_Products")
+        Assert.Equal({True, True, True, False}, {"Opal", "Rubin", "VET", "One"}.Select(Function(p) CBool(products(p))).ToArray())
+    End Sub
+
 End Class

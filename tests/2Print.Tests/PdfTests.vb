@@ -12,6 +12,7 @@ Public Class PdfTests
         Dim reader As New PdfReader(Path.Combine(output, "Angebot_4711.txtBG.pdf"))
         Assert.Contains("Mustermann", System.Text.Encoding.Default.GetString(reader.GetPageContent(1)))
         Assert.StartsWith("q" & vbLf & "q 595 0 0 842 0 0 cm /Xi0 Do Q", System.Text.Encoding.ASCII.GetString(reader.GetPageContent(1)))
+        reader.Close()
         Assert.Empty(Seen)
         Assert.Contains("PDF_Ausgabe/Angebot_4711.txtBG.pdf", Opened("Angebot_4711.txtBG.pdf"))
     End Sub
