@@ -45,7 +45,7 @@ Err1:
             Dim ClientSecretJSONfile As String
             ' The client secret JSON must sit in this fixed file under the user's local AppData.
             ' Its "installed" section supplies client_id and client_secret.
-            ClientSecretJSONfile = Environment.GetFolderPath(System.Environment.SpecialFolder.UserProfile) + "\AppData\Local\Calnemex_Christian\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"
+            ClientSecretJSONfile = Environment.GetFolderPath(System.Environment.SpecialFolder.UserProfile) + "\AppData\Local\BribeZa\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"
             ClientSecret64 = My.Computer.FileSystem.ReadAllText(ClientSecretJSONfile)
 
             'Setting Variables...
@@ -76,7 +76,7 @@ Err1:
             Dim GetAuth_id_token As String
 
             'Create new Request
-            Request = System.Net.WebRequest.Create("https://www.googleapis.com/oauth2/v4/token")
+            Request = System.Net.WebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/oauth2/v4/token")
             Dim PostStr As String = "client_id=" + ClientID + "&client_secret=" + ClientSecret + "&refresh_token=" + GetAuth_refresh_token + "&grant_type=refresh_token"
             Dataindex = System.Text.Encoding.UTF8.GetBytes(PostStr)
 
@@ -188,7 +188,7 @@ Err_:
 
         Dim GoogleAddTaskDict As New Dictionary(Of String, String)
 
-        Dim request As WebRequest = WebRequest.Create("https://www.googleapis.com/tasks/v1/lists/%40default/tasks")
+        Dim request As WebRequest = WebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/tasks/v1/lists/%40default/tasks")
         ' The date text gets a fixed time appended. For example, due "2019-04-12" is sent as
         ' "2019-04-12T10:00:00.000Z".
         Dim postdata As String = "{""title"":'" & Title & "',""notes"":'" & notes & "',""position"":'00000000000000000000X',""status"":'needsAction',""due"":'" & due & "T10:00:00.000Z'}"
@@ -218,7 +218,7 @@ Err_:
         dataStream.Close()
         response.Close()
 
-        GoogleAddTaskDict.Add("Status", "OK")
+        GoogleAddTaskDict.Add("FNStatus", "OK")
         GoogleAddTaskDict.Add("kind", respkind)
         GoogleAddTaskDict.Add("id", respid)
         GoogleAddTaskDict.Add("etag", respetag)
@@ -229,14 +229,14 @@ Err_:
 
         Exit Function
 Err_:
-        GoogleAddTaskDict.Add("Status", "ERROR")
+        GoogleAddTaskDict.Add("FNStatus", "Error")
         GoogleAddTaskDict.Add("kind", "")
         GoogleAddTaskDict.Add("id", "")
         GoogleAddTaskDict.Add("etag", "")
         GoogleAddTaskDict.Add("selfLink", "")
         GoogleAddTaskDict.Add("status", "")
         GoogleAddTaskDict.Add("due", "")
-        Exit Function
+        Return GoogleAddTaskDict
 
     End Function
 
@@ -245,7 +245,7 @@ Err_:
 
         Dim GoogleCalendarDict As New Dictionary(Of String, String)
 
-        Dim request As WebRequest = WebRequest.Create("https://www.googleapis.com/calendar/v3/calendars/primary/events")
+        Dim request As WebRequest = WebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/calendar/v3/calendars/primary/events")
 
         ' Line breaks and "< br/>" become the JSON escape \n so the description stays a
         ' single-line string literal.
@@ -288,7 +288,7 @@ Err_:
 
         Exit Function
 Err_:
-        GoogleCalendarDict.Add("RespStatus", "ERROR")
+        GoogleCalendarDict.Add("RespStatus", "Error")
         GoogleCalendarDict.Add("kind", "")
         GoogleCalendarDict.Add("id", "")
         GoogleCalendarDict.Add("etag", "")
@@ -314,7 +314,7 @@ Err_:
             client.DefaultRequestHeaders.Add("X-Upload-Content-Length", fileStream.Length.ToString())
             ' Step one of a resumable upload: the metadata is posted, and the session URI comes
             ' back in the Location header.
-            Dim requestMessage As HttpRequestMessage = New HttpRequestMessage(HttpMethod.Post, "https://www.googleapis.com/upload/drive/v3/files?uploadType=resumable")
+            Dim requestMessage As HttpRequestMessage = New HttpRequestMessage(HttpMethod.Post, GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/upload/drive/v3/files?uploadType=resumable")
             requestMessage.Content = New StringContent("{""name"": """ & newFileName & """, ""description"": """ & FileDescription & """, ""parents"": [""" & Parents & """],  ""copyRequiresWriterPermission"": false,  ""writersCanShare"": true}")
             'brauchts nicht unbedingt: ""shared"": true,
             requestMessage.Content.Headers.ContentType = New System.Net.Http.Headers.MediaTypeHeaderValue("application/json")

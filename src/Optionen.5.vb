@@ -149,7 +149,7 @@ Err_Button6_Click:
             Exit Function
         End If
 
-        Dim endpoint As String = "https://www.googleapis.com/oauth2/v3/userinfo"
+        Dim endpoint As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/oauth2/v3/userinfo"
 
 
         Dim request As HttpWebRequest = HttpWebRequest.Create(endpoint)
@@ -213,7 +213,7 @@ Err_FnUserinfoCall:
         ' The token is everything after the first space of the header value, for example "Bearer
         ' abc" becomes "abc". With no space, InStr gives 0 and the whole string is used. At most
         ' 1000 characters are taken.
-        Dim request As WebRequest = HttpWebRequest.Create("https://accounts.google.com/o/oauth2/revoke?token=" & refToken)
+        Dim request As WebRequest = HttpWebRequest.Create(GetSetting("2Print", "GoogleAuth", "AccountsBaseUrl", "https://accounts.google.com") & "/o/oauth2/revoke?token=" & refToken)
         Dim data As String = ""
         Dim byteData() As Byte = Encoding.UTF8.GetBytes(data)
 
@@ -296,7 +296,7 @@ Err_LogoffFromGoogle:
 
             Dim client_refresh_token As String
             client_refresh_token = GetSetting("2Print", "GoogleAuth", "refresh_token", "")
-            Dim request As WebRequest = HttpWebRequest.Create("https://www.googleapis.com/oauth2/v4/token")
+            Dim request As WebRequest = HttpWebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/oauth2/v4/token")
             ' The refresh token is not written back here, so the one stored at first authorization
             ' stays in use for every later refresh.
             Dim data As String = "client_id=" + client_id + "&client_secret=" + client_secret + "&refresh_token=" + client_refresh_token + "&grant_type=refresh_token"
@@ -623,7 +623,7 @@ Err_LinkLabel1_LinkClicked:
             Exit Function
         End If
         ' FileFolderStr is inserted into the path unencoded, so it must be a bare file ID.
-        Dim endpoint As String = "https://www.googleapis.com/drive/v3/files/" & FileFolderStr
+        Dim endpoint As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files/" & FileFolderStr
         Dim request As HttpWebRequest = HttpWebRequest.Create(endpoint)
         request.Method = "GET"
         request.Headers.Add(HttpRequestHeader.Authorization, GetAuth_DoGoogleAuthorization)

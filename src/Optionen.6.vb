@@ -5,7 +5,7 @@ Partial Public Class Optionen
     ''' Checks all fifteen template fields one after another and reports a single total, so every
     ''' missing file is counted rather than only the first.
     ''' </summary>
-    Private Sub LinkLabel20_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel20_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel20.LinkClicked
         On Error GoTo L1
 
         ' Counts the fields whose file GoogleDrive_GETFileFileExists does not confirm. For
@@ -39,7 +39,7 @@ L1:
         Resume L0
     End Sub
 
-    Private Sub LinkLabel2_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+    Private Sub LinkLabel2_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         On Error GoTo L1
         ' An empty VET field ends here without a lookup or any message.
         If VET.Text = "" Then Exit Sub
@@ -65,8 +65,8 @@ L1:
         Dim GetAuthCode As String = GetAuth_DoFirstGoogleAuthorization()
         If GetAuthCode = "error" Then
             ' Kill raises an error when no file matches, so the file is deleted only if it exists.
-            If IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Calnemex_Welrerel\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user") Then
-                Kill(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Calnemex_Welrerel\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
+            If IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user") Then
+                Kill(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
             End If
 
             SaveSetting("2Print", "GoogleAuth", "User", "")
@@ -111,10 +111,6 @@ L1:
         Label3.Visible = False
         Username.Enabled = True
         eMailadresse.Enabled = True
-    End Sub
-
-    Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-
     End Sub
 
     ''' <summary>
@@ -255,7 +251,7 @@ L1:
             Exit Sub
         End If
 
-        Dim postURL = "https://www.googleapis.com/oauth2/v3/userinfo"
+        Dim postURL = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/oauth2/v3/userinfo"
 
         Dim objRequest As Net.HttpWebRequest = Net.WebRequest.Create(postURL)
         objRequest.Method = "GET"

@@ -29,7 +29,7 @@ Partial Public Class Ribbon2
         ' All four conditions must hold: the login flag reads "true" in any letter case, user name
         ' and email are stored, and the client secret file exists under the local profile.
         ' Otherwise the run stops before any thread or window is started.
-        If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Demo_Vendor\2Print\" & "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") = True Then
+        If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\" & "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") = True Then
         Else
             MsgBox("Bitte in Optionen mit Google Anmelden!")
             Exit Sub
@@ -565,7 +565,7 @@ Partial Public Class Ribbon2
         ' message.
         On Error GoTo L1
 
-        Dim httpWebRequest1 As WebRequest = WebRequest.Create("https://www.googleapis.com/drive/v3/files")
+        Dim httpWebRequest1 As WebRequest = WebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files")
         ' For example, name "X" and parent "abc" give
         ' {"name":"X","mimeType":"application/vnd.google-apps.folder","parents":["abc"]}.
         Dim body As String = "{""name"":""" & Name & """,""mimeType"":""application/vnd.google-apps.folder"",""parents"":[""" & Parents & """]}"

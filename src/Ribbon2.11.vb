@@ -14,7 +14,7 @@ Partial Public Class Ribbon2
         ' Nothing without a message, so callers must test for Nothing.
         On Error GoTo L1
         Dim Request As WebRequest
-        Dim Uristr As String = "https://www.googleapis.com/drive/v3/files/" & GoogleDriveFileID & "?addParents=" & AddtoParents
+        Dim Uristr As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files/" & GoogleDriveFileID & "?addParents=" & AddtoParents
         Dim webPageStream As String
         Request = WebRequest.Create(Uristr)
         ' The body is empty because addParents in the query does the work, and the existing
@@ -55,7 +55,7 @@ L1:     '
     Public Function GoogleDrive_FolderAddPermisson(FileOrFolder As String, Optional expirationTime As String = "") As String
         On Error GoTo L1
         Dim Request As WebRequest
-        Dim Uristr As String = "https://www.googleapis.com/drive/v3/files/" & FileOrFolder & "/permissions"
+        Dim Uristr As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files/" & FileOrFolder & "/permissions"
         Dim webPageStream As String
         Request = WebRequest.Create(Uristr)
         Dim postData As String = ""
@@ -110,7 +110,7 @@ L1:     '
             Exit Function
         End If
 
-        Dim Uristr As String = "https://www.googleapis.com/drive/v3/files/" & FileFolderStr & "?fields=webViewLink"
+        Dim Uristr As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files/" & FileFolderStr & "?fields=webViewLink"
         Dim request As HttpWebRequest = WebRequest.Create(Uristr)
         request.Method = "GET"
         'nur wenn AllowFileDiskovery false

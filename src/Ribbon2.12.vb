@@ -38,7 +38,7 @@ Partial Public Class Ribbon2
         Dim NewfileName As String = ""
         Dim AnzahlangehaengterDateien As Long = 0
 
-        Dim strFilePath As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Example_Vendor\2Print\" & "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"
+        Dim strFilePath As String = Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\" & "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"
 
         ' Google login requires all three registry values and the client secret file. Otherwise
         ' the user is sent to the options.
@@ -496,7 +496,7 @@ Partial Public Class Ribbon2
                 MsgBox("Fehler exit")
                 Exit Function
             End If
-            Dim DraftsUrl As String = "https://www.googleapis.com/gmail/v1/users/" & GetSetting("2Print", "GoogleAuth", "UserEmail", "") & "/drafts"
+            Dim DraftsUrl As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/gmail/v1/users/" & GetSetting("2Print", "GoogleAuth", "UserEmail", "") & "/drafts"
             Using client As New System.Net.Http.HttpClient
                 client.DefaultRequestHeaders.Add("Authorization", GetAuth_DoGoogleAuthorization())
                 Dim Drafts As JObject = JObject.Parse(Await client.GetStringAsync(DraftsUrl))

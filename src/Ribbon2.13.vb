@@ -62,78 +62,78 @@ Partial Public Class Ribbon2
         If VET_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.VET_GoogleFileIDstr = VET_GoogleFileIDstr
             ' SaveSetting writes to the per-user Visual Basic settings under application "2Print"
-            ' and section "JOSKO_Produkte". The key names are what the stored IDs are found under.
-            SaveSetting("2Print", "JOSKO_Produkte", "VET", VET_GoogleFileIDstr)
+            ' and section "DALVAVAN_Produkte". The key names are what the stored IDs are found under.
+            SaveSetting("2Print", "DALVAVAN_Produkte", "VET", VET_GoogleFileIDstr)
         End If
 
         If BET_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.BET_GoogleFileIDstr = BET_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "BET", BET_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "BET", BET_GoogleFileIDstr)
         End If
 
         If MET_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.MET_GoogleFileIDstr = MET_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "MET", MET_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "MET", MET_GoogleFileIDstr)
         End If
 
         If NEVOS_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.NEVOS_GoogleFileIDstr = NEVOS_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "NEVOS", NEVOS_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "NEVOS", NEVOS_GoogleFileIDstr)
         End If
 
         If VITAS_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.VITAS_GoogleFileIDstr = VITAS_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "VITAS", VITAS_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "VITAS", VITAS_GoogleFileIDstr)
         End If
 
         If Opal_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Opal_GoogleFileIDstr = Opal_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Opal", Opal_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Opal", Opal_GoogleFileIDstr)
         End If
 
         If Opal_Alu_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Opal_Alu_GoogleFileIDstr = Opal_Alu_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Opal_Alu", Opal_Alu_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Opal_Alu", Opal_Alu_GoogleFileIDstr)
         End If
 
         If Topas_Serie_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Topas_Serie_GoogleFileIDstr = Topas_Serie_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Topas_Serie", Topas_Serie_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Topas_Serie", Topas_Serie_GoogleFileIDstr)
         End If
 
         If Safir_Serie_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Safir_Serie_GoogleFileIDstr = Safir_Serie_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Safir_Serie", Safir_Serie_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Safir_Serie", Safir_Serie_GoogleFileIDstr)
         End If
 
         If SafirBlue_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.SafirBlue_GoogleFileIDstr = SafirBlue_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "SafirBlue", SafirBlue_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "SafirBlue", SafirBlue_GoogleFileIDstr)
         End If
 
         If Diamant_Titan_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Diamant_Titan_GoogleFileIDstr = Diamant_Titan_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Diamant_Titan", Diamant_Titan_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Diamant_Titan", Diamant_Titan_GoogleFileIDstr)
         End If
 
         If Platin_Serie_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Platin_Serie_GoogleFileIDstr = Platin_Serie_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Platin_Serie", Platin_Serie_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Platin_Serie", Platin_Serie_GoogleFileIDstr)
         End If
 
         If Platin_Blue_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Platin_Blue_GoogleFileIDstr = Platin_Blue_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Platin_Blue", Platin_Blue_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Platin_Blue", Platin_Blue_GoogleFileIDstr)
         End If
 
         If Rubin_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.Rubin_GoogleFileIDstr = Rubin_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "Rubin", Rubin_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "Rubin", Rubin_GoogleFileIDstr)
         End If
 
         If One_GoogleFileIDstr <> "" Then 'nicht löschen, erkennung für update falls Fehlerhafte Rückgabe
             Me.One_GoogleFileIDstr = One_GoogleFileIDstr
-            SaveSetting("2Print", "JOSKO_Produkte", "One", One_GoogleFileIDstr)
+            SaveSetting("2Print", "DALVAVAN_Produkte", "One", One_GoogleFileIDstr)
         End If
     End Sub
 
@@ -155,7 +155,7 @@ Partial Public Class Ribbon2
         End If
 
         Dim request As String = "corpus=user&q='" & parents & "' in parents and name='" & Filename & "' and mimeType='" & MimeType & "' and trashed = " & trashed
-        Dim sURL As String = "https://www.googleapis.com/drive/v3/files?" & request
+        Dim sURL As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files?" & request
 
         Dim myHttpWebRequest As HttpWebRequest = CType(WebRequest.Create(sURL), HttpWebRequest)
 

@@ -252,7 +252,7 @@ Partial Public Class Ribbon2
         ' e-mail and user name are set, and the client secret file exists. The same test at 241
         ' picks the sending path, so both must stay identical for the sender placeholders to match
         ' the account used.
-        If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Calnemex_Developer\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") = True Then
+        If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") = True Then
             HTMLBody = Replace(HTMLBody, Placeholder_UserUsername, GetSetting("2Print", "GoogleAuth", "User", ""), 1, -1, CompareMethod.Text)
             HTMLBody = Replace(HTMLBody, Placeholder_UserEMailAdresse, GetSetting("2Print", "GoogleAuth", "UserEmail", ""), 1, -1, CompareMethod.Text)
         Else
@@ -271,7 +271,7 @@ Partial Public Class Ribbon2
         PDFInfo.Label2.Text = "Hintergrund wurde hinzugefügt!"
         PDFInfo.Refresh()
 
-        If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Calnemex_Developer\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") = True Then
+        If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") = True Then
             PDFInfo.Label2.Text = "Erstelle Objekt 'Gmail'"
             PDFInfo.Refresh()
             Dim Tree As String = ""

@@ -286,7 +286,7 @@ Partial Public Class Ribbon2
 
                 ' This condition must stay identical to the one that chooses Gmail below, so the
                 ' signature identity matches the account the draft is created in.
-                If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Calnemex_Christian\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") Then
+                If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") Then
                     StrBody = Replace(StrBody, Placeholder_UserUsername, GetSetting("2Print", "GoogleAuth", "User", ""), 1, -1, vbTextCompare)
                     StrBody = Replace(StrBody, Placeholder_UserEMailAdresse, GetSetting("2Print", "GoogleAuth", "UserEmail", ""), 1, -1, vbTextCompare)
                 Else
@@ -299,7 +299,7 @@ Partial Public Class Ribbon2
                 '#########
                 '########################
                 '### If condition to see if GOOGLE or OUTLOOK is used 
-                If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\Calnemex_Christian\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") Then
+                If GetSetting("2Print", "GoogleAuth", "UserLoggedIn", "").ToLower = "true" And GetSetting("2Print", "GoogleAuth", "UserEmail", "") <> "" And GetSetting("2Print", "GoogleAuth", "User", "") <> "" And File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json") Then
                     frmProgressbar.Label2.Text = "Erstelle Objekt 'Gmail'"
                     frmProgressbar.Refresh()
                     '########################

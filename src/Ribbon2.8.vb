@@ -137,11 +137,11 @@ Err1:
 
                 ' The upload endpoint takes the raw message as a message/rfc822 body.
                 ' "messages/send" sends it at once, while "drafts" only stores it.
-                sendtype = "https://www.googleapis.com/upload/gmail/v1/users/" & Auth & "/messages/send"
+                sendtype = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/upload/gmail/v1/users/" & Auth & "/messages/send"
 
             Else
 
-                sendtype = "https://www.googleapis.com/upload/gmail/v1/users/" & Auth & "/drafts"
+                sendtype = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/upload/gmail/v1/users/" & Auth & "/drafts"
 
             End If
 
@@ -199,11 +199,11 @@ Err1:
 
         If SendWithoutPrompt Then
 
-            sendtype = "https://www.googleapis.com/upload/gmail/v1/users/" & Auth & "/messages/send"
+            sendtype = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/upload/gmail/v1/users/" & Auth & "/messages/send"
 
         Else
 
-            sendtype = "https://www.googleapis.com/upload/gmail/v1/users/" & Auth & "/drafts"
+            sendtype = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/upload/gmail/v1/users/" & Auth & "/drafts"
 
         End If
 

@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports System.Reflection
 Imports Microsoft.Office.Tools.Ribbon
 
@@ -17,6 +18,10 @@ Public Module Desktop
     Public ReadOnly Prepared As String = Path.Combine(Path.GetTempPath(), "max.mustermann@kunde.at")
     Public ReadOnly Sample As String = Path.Combine(DataFolder, "Angebot_4711.txt")
 
+    Public ReadOnly GoogleFolder As String = Path.Combine(Path.GetTempPath(), "2print-google-" & Process.GetCurrentProcess().Id)
+    Public Const GoogleAddress As String = "http://127.0.0.1:18765"
+    Private google As Process
+
     Private ReadOnly answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Public ReadOnly Seen As New List(Of String)
     Private ReadOnly waiting As New Dictionary(Of Form, Date)
@@ -34,6 +39,11 @@ Public Module Desktop
             If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Next
         Directory.CreateDirectory(Path.Combine(SystemDrive, "2Print"))
+        If Directory.Exists(GoogleFolder) Then
+            For Each received As String In Directory.GetFiles(GoogleFolder, "*-*.*")
+                File.Delete(received)
+            Next
+        End If
         File.Copy(Path.Combine(DataFolder, "DALVAVANBriefkopfNEU.jpg"), Path.Combine(SystemDrive, "2Print", "DALVAVANBriefkopfNEU.jpg"))
         Environment.SetEnvironmentVariable("SYSTEMDRIVE", SystemDrive)
         Environment.SetEnvironmentVariable("OUTLOOK_STUB_DIR", OutlookFolder)
@@ -45,6 +55,53 @@ Public Module Desktop
         If watcher IsNot Nothing Then watcher.Dispose()
         watcher = Nothing
     End Sub
+
+    ''' <summary>
+    ''' The Google stand-in runs for the whole test run; 2Print's settings point it there and hold the
+    ''' client secret that the options' sign-in picked.
+    ''' </summary>
+    Public Sub UseGoogleStandIn()
+        ' Sign-out and a failed token refresh leave their response open, each holding one of the two
+        ' connections a program gets to one server; the tests reach every Google address at one stand-in.
+        Net.ServicePointManager.DefaultConnectionLimit = 20
+        If google Is Nothing Then
+            Dim server As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "Google", "bin", "Debug", "net48", "Google.exe"))
+            google = Process.Start(New ProcessStartInfo("mono", """" & server & """ 18765 """ & GoogleFolder & """") With {.UseShellExecute = False})
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() google.Kill()
+            For i As Integer = 1 To 100
+                Try
+                    Using client As New Net.WebClient()
+                        client.DownloadData(GoogleAddress & "/picture.png")
+                    End Using
+                    Exit For
+                Catch ex As Net.WebException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+        End If
+        SaveSetting("2Print", "GoogleAuth", "ApiBaseUrl", GoogleAddress)
+        SaveSetting("2Print", "GoogleAuth", "AccountsBaseUrl", GoogleAddress)
+        File.Copy(Path.Combine(Path.GetDirectoryName(google.StartInfo.Arguments.Split(""""c)(1)), "client_secret.json"),
+                  Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"), True)
+    End Sub
+
+    ''' <summary>Signs in to Google in the options dialog, as a user would.</summary>
+    Public Sub SignIn()
+        UseGoogleStandIn()
+        Dim options As New _2Print.Optionen()
+        options.Show()
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
+        options.Close()
+    End Sub
+
+    Public Sub Raise(control As Control, eventMethod As String, args As EventArgs)
+        control.GetType().GetMethod(eventMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
+    ''' <summary>What the Google stand-in wrote of one kind (draft, task, event), oldest first.</summary>
+    Public Function GoogleItems(kind As String) As String()
+        Return Directory.GetFiles(GoogleFolder, kind & "-*").OrderBy(Function(f) File.GetLastWriteTimeUtc(f)).Select(Function(f) File.ReadAllText(f)).ToArray()
+    End Function
 
     ''' <summary>Starts Word on the document with the 2Print ribbon, as the Word stand-in does.</summary>
     Public Function StartWord(Optional document As String = Nothing) As RibbonBase

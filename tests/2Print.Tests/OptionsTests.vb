@@ -8,10 +8,6 @@ Public Class OptionsTests
         Return options
     End Function
 
-    Private Shared Sub Raise(control As Control, eventMethod As String, args As EventArgs)
-        control.GetType().GetMethod(eventMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
-    End Sub
-
     <Fact>
     Public Sub OkSavesTheSettingsThatTheRibbonAndTheDialogReadBack()
         CleanMachine()

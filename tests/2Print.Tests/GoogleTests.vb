@@ -1,0 +1,134 @@
+Public Class GoogleTests
+
+    Private Shared ReadOnly TokenFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "token", "Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
+
+    <Fact>
+    Public Sub SignInShowsTheAccountAndEnablesDriveSignOutClearsIt()
+        CleanMachine()
+        InstalledWord()
+        UseGoogleStandIn()
+        Dim options As New _2Print.Optionen()
+        options.Show()
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
+        Assert.Equal("Anna Berger" & vbCrLf & "anna.berger@dalvavan.example" & vbCrLf, Control(Of Label)(options, "Label4").Text)
+        Assert.False(Control(Of System.Windows.Forms.Button)(options, "Button7").Enabled)
+        Assert.Equal("true", GetSetting("2Print", "GoogleAuth", "UserLoggedIn"))
+        Assert.Equal("anna.berger@dalvavan.example", GetSetting("2Print", "GoogleAuth", "UserEmail"))
+        Assert.StartsWith("1//", GetSetting("2Print", "GoogleAuth", "refresh_token"))
+        options.Close()
+
+        Dim ribbon = StartWord()
+        Assert.True(Button(ribbon, "AngebviaGoogleDrive").Enabled)
+        Assert.True(Button(ribbon, "Button3").Enabled)
+
+        Dim signedIn As String = GetSetting("2Print", "GoogleAuth", "access_token")
+        options = New _2Print.Optionen()
+        options.Show()
+        Answer("Sie wurden erfolgreich abgemeldet!", "OK")
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button8"), "OnClick", EventArgs.Empty)
+        options.Close()
+        Assert.Equal(0, Unanswered)
+        For Each key In {"User", "UserEmail", "UserPicturePathUrl", "access_token", "token_type", "expires_in", "expires_in_datetime", "refresh_token", "scope", "id_token"}
+            Assert.Equal("", GetSetting("2Print", "GoogleAuth", key))
+        Next
+        Assert.Equal("false", GetSetting("2Print", "GoogleAuth", "UserLoggedIn"))
+        Dim revoked = Assert.Throws(Of Net.WebException)(Sub()
+                                                              Dim check = Net.WebRequest.Create(GoogleAddress & "/oauth2/v3/userinfo")
+                                                              check.Headers.Add("Authorization", "Bearer " & signedIn)
+                                                              check.GetResponse().Close()
+                                                          End Sub)
+        Assert.Equal(Net.HttpStatusCode.Unauthorized, CType(revoked.Response, Net.HttpWebResponse).StatusCode)
+        revoked.Response.Close()
+        Assert.Empty(Seen)
+    End Sub
+
+    <Fact>
+    Public Sub MailButtonMakesAGmailDraftWithTheReminderTask()
+        CleanMachine()
+        Dim ribbon = InstalledWord(Document("Angebot_4711.txt", "10.12.2026", "10.12.2030"))
+        SignIn()
+        File.WriteAllText(Path.Combine(Root, "angebot.html"), "<html><body><p>XXXUSERNAMEXXX</p></body></html>")
+        SaveSetting("2Print", "PDF", "Angebot_HTML_body", Path.Combine(Root, "angebot.html"))
+        SaveSetting("2Print", "PDF", "OutlookTask", 1)
+        Invoke(ribbon, "LoadUserSettings")
+        Button(ribbon, "PDFMail").PerformClick()
+        Assert.Empty(Seen)
+        Assert.Empty(OutlookItems("mail"))
+        Dim draft As String = GoogleItems("draft").Single()
+        Assert.Contains("to: max.mustermann@kunde.at;" & vbLf, draft)
+        Assert.Contains("subject: =?UTF-8?Q?Angebot_Projekt_MM-4711/Upd001?=" & vbLf, draft)
+        Assert.Contains("Anna Berger?=<anna.berger@dalvavan.example>" & vbLf, draft)
+        Assert.Contains("Content-Disposition: attachment; filename=""Angebot_4711.txtBG.pdf""", draft)
+        Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<html><body><p>Sehr geehrter Herr Mustermann!</p><p>Anna Berger</p></body></html>")), draft)
+        Assert.Contains("mail.google.com/mail/u/0/#drafts/t", Opened("#drafts/"))
+        ' The reminder falls twelve days after the document's date, a Sunday, so it moves to Monday.
+        Dim task = Newtonsoft.Json.Linq.JObject.Parse(GoogleItems("task").Single())
+        Assert.Equal("Max Mustermann - 0664 1234567 - Angebot MM-4711/Upd001 nachrufen", CStr(task("title")))
+        Assert.Equal(New Date(2030, 12, 23, 10, 0, 0), CDate(task("due")).ToUniversalTime())
+
+        SaveSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", 1)
+        Button(ribbon, "PDFMail").PerformClick()
+        Dim calendarEvent = Newtonsoft.Json.Linq.JObject.Parse(GoogleItems("event").Single())
+        Assert.Equal(New Date(2030, 12, 23, 11, 0, 0), calendarEvent("start")("dateTime").ToObject(Of Date)())
+        Assert.Equal(New Date(2030, 12, 23, 12, 0, 0), calendarEvent("end")("dateTime").ToObject(Of Date)())
+        Assert.Equal("büro", CStr(calendarEvent("location")))
+        Assert.Empty(Seen)
+    End Sub
+
+    <Fact>
+    Public Sub CollectedSendPutsEveryPreparedFileIntoOneDraft()
+        CleanMachine()
+        Dim ribbon = InstalledWord()
+        SignIn()
+        File.WriteAllText(Path.Combine(Root, "angebot.html"), "<html><body></body></html>")
+        SaveSetting("2Print", "PDF", "Angebot_HTML_body", Path.Combine(Root, "angebot.html"))
+        Invoke(ribbon, "LoadUserSettings")
+        Answer("Für den Versand vorbereitet!", "OK")
+        Button(ribbon, "Button4").PerformClick()
+        File.Move(Path.Combine(Prepared, "Angebot_4711.txtBG.pdf"), Path.Combine(Prepared, "Angebot_4700.txtBG.pdf"))
+        Button(ribbon, "Button5").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+        Dim draft As String = GoogleItems("draft").Single()
+        Assert.Contains("filename=""Angebot_4711.txtBG.pdf""", draft)
+        Assert.Contains("Angebot_4700.txtBG.pdf""" & vbLf, draft)
+        Assert.False(Directory.Exists(Prepared))
+    End Sub
+
+    <Fact>
+    Public Sub TokenIsRefreshedOnlyOnceExpired()
+        CleanMachine()
+        InstalledWord()
+        SignIn()
+        Dim ribbon = StartWord()
+        Dim stored As String = GetSetting("2Print", "GoogleAuth", "access_token")
+        Assert.Equal("Bearer " & stored, _2Print.Funktionen.GetAuth_DoGoogleAuthorization())
+        SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(Now.AddMinutes(-5)))
+        Dim refreshed As String = _2Print.Funktionen.GetAuth_DoGoogleAuthorization()
+        Assert.NotEqual("Bearer " & stored, refreshed)
+        Assert.Equal("Bearer " & GetSetting("2Print", "GoogleAuth", "access_token"), refreshed)
+        Assert.True(CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime")) > Now.AddMinutes(50))
+        SaveSetting("2Print", "GoogleAuth", "refresh_token", "1//unknown")
+        SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(Now.AddMinutes(-5)))
+        Assert.Equal("error", _2Print.Funktionen.GetAuth_DoGoogleAuthorization())
+    End Sub
+
+    <Fact>
+    Public Sub MimeMessageEncodesSubjectBodyAndEachAttachment()
+        CleanMachine()
+        Dim ribbon = InstalledWord()
+        SaveSetting("2Print", "GoogleAuth", "User", "Jörg Müller")
+        Dim first As String = Root & "\a.pdf"
+        Dim second As String = Root & "\b.pdf"
+        File.WriteAllText(first, "eins")
+        File.WriteAllText(second, "zwei")
+        Dim mime As String = CStr(Invoke(ribbon, "CreateMimeMessageMultipart", False, "k@kunde.at", "Angebot für Größe 4", "<p>Grüße</p>", {first, second}, "", "", "", ""))
+        Assert.Contains("subject: =?UTF-8?Q?Angebot_f=C3=BCr_Gr=C3=B6=C3=9Fe_4?=" & vbLf, mime)
+        Assert.Contains("J=C3=B6rg M=C3=BCller?=<", mime)
+        Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<p>Grüße</p>")), mime)
+        Assert.Equal(2, Text.RegularExpressions.Regex.Matches(mime, "Content-Disposition: attachment").Count)
+        Assert.Contains("filename=""b.pdf""" & vbLf & vbLf & Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("zwei")), mime)
+        Assert.Equal("ERROR 2", Invoke(ribbon, "CreateMimeMessageMultipart", False, "k@kunde.at", "x", "y", {first, Root & "\fehlt.pdf"}, "", "", "", ""))
+    End Sub
+
+End Class
