@@ -134,10 +134,33 @@ Public Module GoogleServer
             Case target = "GET /picture.png"
                 response.ContentType = "image/png"
                 Return Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAYAAAAfFcSJAAAADUlEQVR42mNk+M9QDwADhgGAWjR9awAAAABJRU5ErkJggg==")
+            Case target = "PUT /upload/drive/v3/files" AndAlso uploads.ContainsKey(query("upload_id"))
+                ' Resumable upload, at the session address without a token: "bytes */total" asks how far it got, "bytes first-last/total" sends a chunk.
+                Dim upload As JObject = uploads(query("upload_id"))
+                Dim range = Regex.Match(If(request.Headers("Content-Range"), ""), "bytes (\*|(\d+)-(\d+))/(\d+)")
+                If upload("done") IsNot Nothing Then Return Brief(files(CStr(upload("done"))))
+                Dim saved As String = Path.Combine(folder, "drive", query("upload_id"))
+                Directory.CreateDirectory(Path.GetDirectoryName(saved))
+                If range.Groups(2).Success Then
+                    Using part As New FileStream(saved, FileMode.Append)
+                        part.Write(bytes, 0, bytes.Length)
+                    End Using
+                End If
+                Dim received As Long = If(File.Exists(saved), New FileInfo(saved).Length, 0)
+                If received < CLng(range.Groups(4).Value) Then
+                    status = 308
+                    response.StatusDescription = "Resume Incomplete"
+                    If received > 0 Then response.AddHeader("Range", "bytes=0-" & (received - 1))
+                    Return Nothing
+                End If
+                Dim item As JObject = AddFile(CStr(upload("name")), If(CStr(upload("mimeType")), "application/octet-stream"), CStr(upload("parents")(0)))
+                File.Move(saved, Path.Combine(folder, "drive", CStr(item("id")) & "-" & CStr(item("name"))))
+                upload("done") = item("id")
+                Return Brief(item)
         End Select
         Dim bearer As String = Mid(request.Headers("Authorization"), 8)
         SyncLock gate
-            If Not request.Headers("Authorization").StartsWith("Bearer ") OrElse Not accessTokens.Contains(bearer) Then Return Fail(status, 401, "Invalid Credentials")
+            If Not CStr(request.Headers("Authorization")).StartsWith("Bearer ") OrElse Not accessTokens.Contains(bearer) Then Return Fail(status, 401, "Invalid Credentials")
         End SyncLock
         Dim parts As String() = target.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
         Select Case True
@@ -211,12 +234,6 @@ Public Module GoogleServer
                 uploads(id) = JObject.Parse(body)
                 response.AddHeader("Location", address & "/upload/drive/v3/files?uploadType=resumable&upload_id=" & id)
                 Return Nothing
-            Case target = "PUT /upload/drive/v3/files" AndAlso uploads.ContainsKey(query("upload_id"))
-                Dim metadata As JObject = uploads(query("upload_id"))
-                Dim item As JObject = AddFile(CStr(metadata("name")), If(request.ContentType, "application/octet-stream"), CStr(metadata("parents")(0)))
-                Directory.CreateDirectory(Path.Combine(folder, "drive"))
-                File.WriteAllBytes(Path.Combine(folder, "drive", CStr(item("id")) & "-" & CStr(item("name"))), bytes)
-                Return Brief(item)
         End Select
         Return Fail(status, 404, "Not Found")
     End Function

@@ -1,0 +1,48 @@
+Imports Newtonsoft.Json.Linq
+
+Public Class DriveTests
+
+    Private Shared Function Drive() As JArray
+        Return JArray.Parse(File.ReadAllText(Path.Combine(GoogleFolder, "drive.json")))
+    End Function
+
+    Private Shared Function InFolder(folderId As String) As String()
+        Return Drive().Where(Function(f) f("parents").Values(Of String).Contains(folderId)).Select(Function(f) CStr(f("name"))).OrderBy(Function(n) n).ToArray()
+    End Function
+
+    Private Shared Function DriveWord(Optional document As String = Nothing) As Microsoft.Office.Tools.Ribbon.RibbonBase
+        Dim ribbon = InstalledWord(document)
+        SignIn()
+        File.WriteAllText(Path.Combine(Root, "angebot.html"), "<html><body><!--ABSCHNITT_GOOGLEDRIVE<a href=""XXXLINKXXX"">Ihr Angebot</a>--><!--ABSCHNITT_GOOGLEDRIVE_ENDE--></body></html>")
+        SaveSetting("2Print", "PDF", "Angebot_HTML_body", Path.Combine(Root, "angebot.html"))
+        SaveSetting("2Print", "PDF", "GoogleDriveSharedFolderID", "0A2PrintSharedFolder")
+        Return StartWord(document)
+    End Function
+
+    <Fact>
+    Public Sub OfferViaDriveSharesAFolderWithThePdfAndItsBrochures()
+        CleanMachine()
+        Dim ribbon = DriveWord()
+        ' The brochure lookup that each Drive job starts on a thread of its own, here finished beforehand.
+        Invoke(ribbon, "GetDalvavanProduct_GoogleDriveFileIDstr")
+        Dim opal As String = Drive().Single(Function(f) CStr(f("name")) = "Opal.pdf")("id").ToString()
+        Assert.Equal(opal, GetSetting("2Print", "DALVAVAN_Produkte", "Opal"))
+        ribbon = StartWord()
+        Button(ribbon, "AngebviaGoogleDrive").PerformClick()
+        Assert.Empty(Seen)
+        Dim folder = Drive().Cast(Of JObject)().Last(Function(f) CStr(f("mimeType")) = "application/vnd.google-apps.folder")
+        Assert.StartsWith("Max Mustermann - Angebot - ", CStr(folder("name")))
+        Assert.Equal({"0A2PrintSharedFolder"}, folder("parents").Values(Of String).ToArray())
+        Assert.Equal("anyone", CStr(folder("permissions")(0)("type")))
+        Assert.Equal({"Max Mustermann", "Opal.pdf", "VET_Innentuer.pdf"}, InFolder(CStr(folder("id"))))
+        Dim uploaded As String = Directory.GetFiles(Path.Combine(GoogleFolder, "drive"), "*-Max Mustermann").Single()
+        Assert.Equal(File.ReadAllBytes(Path.Combine(SystemDrive, "2Print", "PDF_Ausgabe", "Angebot_4711.txtBG.pdf")), File.ReadAllBytes(uploaded))
+        Dim draft As String = GoogleItems("draft").Last()
+        Dim body As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Text.RegularExpressions.Regex.Match(draft, "base64\n\n(\S+)").Groups(1).Value))
+        Assert.Equal("<html><body><p>Sehr geehrter Herr Mustermann!</p><a href=""https://drive.google.com/drive/folders/" & CStr(folder("id")) & """>Ihr Angebot</a></body></html>", body)
+        Assert.DoesNotContain("attachment", draft)
+        Assert.Equal({"Angebot_4711.txtBG.pdf"}, Directory.GetFiles(Path.Combine(SystemDrive, "2Print", "PDF_Ausgabe")).Select(Function(f) Path.GetFileName(f)).ToArray())
+        Assert.False(Field(Of Boolean)(ribbon, "Opal"))
+    End Sub
+
+End Class
