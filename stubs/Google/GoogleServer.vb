@@ -154,8 +154,8 @@ Public Module GoogleServer
                     Return Nothing
                 End If
                 Dim item As JObject = AddFile(CStr(upload("name")), If(CStr(upload("mimeType")), "application/octet-stream"), CStr(upload("parents")(0)))
-                File.Move(saved, Path.Combine(folder, "drive", CStr(item("id")) & "-" & CStr(item("name"))))
                 upload("done") = item("id")
+                File.Move(saved, Path.Combine(folder, "drive", CStr(item("id")) & "-" & Path.GetFileName(CStr(item("name")).Replace("\"c, "/"c))))
                 Return Brief(item)
         End Select
         Dim bearer As String = Mid(request.Headers("Authorization"), 8)

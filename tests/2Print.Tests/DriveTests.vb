@@ -45,4 +45,25 @@ Public Class DriveTests
         Assert.False(Field(Of Boolean)(ribbon, "Opal"))
     End Sub
 
+    <Fact>
+    Public Sub OptionsCheckTheBrochureIdsOnDrive()
+        CleanMachine()
+        InstalledWord()
+        SignIn()
+        Dim options As New _2Print.Optionen()
+        options.Show()
+        Control(Of TextBox)(options, "VET").Text = Drive().Single(Function(f) CStr(f("name")) = "VET_Innentuer.pdf")("id").ToString()
+        Answer("Die Datei ist gültig und wurde auf Google Drive gefunden!", "OK")
+        Raise(Control(Of LinkLabel)(options, "LinkLabel2"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+        Control(Of TextBox)(options, "VET").Text = "gibt-es-nicht"
+        Answer("ACHTUNG: Die Datei wurde nicht auf Google Drive gefunden!", "OK")
+        Raise(Control(Of LinkLabel)(options, "LinkLabel2"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+        ' The first start stored placeholders for the other fourteen brochures.
+        Answer("Es gibt 15 Datei(en) die nicht gefunden wurde(n).", "OK")
+        Raise(Control(Of LinkLabel)(options, "LinkLabel20"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+        options.Close()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+    End Sub
+
 End Class
