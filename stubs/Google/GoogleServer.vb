@@ -181,7 +181,7 @@ Public Module GoogleServer
                 If request.HttpMethod = "GET" Then Return draft
                 Dim update = JObject.Parse(body)
                 Dim raw As String = CStr(update("message")("raw"))
-                Dim mime As String = Encoding.UTF8.GetString(Convert.FromBase64String(raw.Replace("-"c, "+"c).Replace("_"c, "/"c).PadRight((raw.Length + 3) \ 4 * 4, "="c)))
+                Dim mime As String = Encoding.UTF8.GetString(Convert.FromBase64String(raw.Replace("-"c, "+"c).Replace("_"c, "/"c).PadRight(((raw.Length + 3) \ 4) * 4, "="c)))
                 Return StoreMessage(parts(6), DirectCast(draft("message").DeepClone(), JObject), mime, False)
             Case target = "POST /tasks/v1/lists/@default/tasks"
                 Dim task = JObject.Parse(body)

@@ -46,6 +46,25 @@ Public Class DriveTests
     End Sub
 
     <Fact>
+    Public Sub CollectedOffersGoThroughOneSharedFolderAndTheDraftIsUpdated()
+        CleanMachine()
+        Dim ribbon = DriveWord()
+        Answer("Für den Versand vorbereitet!", "OK")
+        Button(ribbon, "Button4").PerformClick()
+        File.Move(Path.Combine(Prepared, "Angebot_4711.txtBG.pdf"), Path.Combine(Prepared, "Angebot_4700.txtBG.pdf"))
+        Invoke(ribbon, "GetDalvavanProduct_GoogleDriveFileIDstr")
+        ribbon = StartWord()
+        Button(ribbon, "Button3").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+        Dim folder = Drive().Cast(Of JObject)().Last(Function(f) CStr(f("mimeType")) = "application/vnd.google-apps.folder")
+        Assert.Equal({"Angebot_4700.txtBG.pdf", "Opal.pdf", "VET_Innentuer.pdf"}, InFolder(CStr(folder("id"))).Select(Function(n) Path.GetFileName(n)).OrderBy(Function(n) n).ToArray())
+        Dim draft As String = GoogleItems("draft").Single()
+        Assert.Contains("drive.google.com/drive/folders/" & CStr(folder("id")), Text.Encoding.UTF8.GetString(Convert.FromBase64String(Text.RegularExpressions.Regex.Match(draft, "base64\n\n(\S+)").Groups(1).Value)))
+        Assert.False(Directory.Exists(Prepared))
+    End Sub
+
+    <Fact>
     Public Sub OptionsCheckTheBrochureIdsOnDrive()
         CleanMachine()
         InstalledWord()
