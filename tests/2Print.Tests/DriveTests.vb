@@ -85,4 +85,26 @@ Public Class DriveTests
         Assert.Empty(Seen)
     End Sub
 
+    <Fact>
+    Public Sub DocumentTextSelectsTheBrochures()
+        CleanMachine()
+        InstalledWord()
+        Dim ribbon = StartWord(Document("Produkte.txt", "Opal - Fenster", "platin - fenster, F001 Fixfenster BLUE, Safir Pure - Türen, Rollladen"))
+        SaveSetting("2Print", "PDF", "GoogleDriveAddAdditionalDoc_SearchStr1", "Rollladen")
+        SaveSetting("2Print", "PDF", "GoogleDriveAddAdditionalDoc_SearchStr4", "Rollladen")
+        SaveSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_StartDate", CStr(Today.AddDays(-1)))
+        SaveSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_EndDate", CStr(Today.AddDays(1)))
+        Invoke(ribbon, "LoadUserSettings")
+        Invoke(ribbon, "GetDalvavanProducts")
+        Invoke(ribbon, "GetAdditionalProducts")
+        ' A Blue brochure needs its series and its BLUE item; Safir Pure alone is only the series.
+        Assert.Equal({True, True, True, False, True, False, True, True},
+                     {"Platin_Serie", "Platin_Blue", "Safir_Serie", "SafirBlue", "VET", "Opal", "GAddDoc1", "GAddDoc4"}.Select(Function(flag) Field(Of Boolean)(ribbon, flag)).ToArray())
+        Invoke(ribbon, "RestoreProducts")
+        SaveSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_StartDate", CStr(Today.AddDays(1)))
+        Invoke(ribbon, "GetAdditionalProducts")
+        Assert.True(Field(Of Boolean)(ribbon, "GAddDoc1"))
+        Assert.False(Field(Of Boolean)(ribbon, "GAddDoc4"))
+    End Sub
+
 End Class
