@@ -94,6 +94,31 @@ Public Module Desktop
         options.Close()
     End Sub
 
+    ''' <summary>
+    ''' Answers the next file or folder dialog, once it has read its folder, with the file name (or, for a
+    ''' folder, as it is) and OK.
+    ''' </summary>
+    Public Sub Choose(Optional fileName As String = Nothing)
+        Dim firstSeen As Date = Date.MaxValue
+        Answer(Function(f)
+                   If f.GetType().Name <> "DialogForm" Then Return False
+                   If firstSeen = Date.MaxValue Then firstSeen = Now
+                   Return Now - firstSeen > TimeSpan.FromSeconds(1.5)
+               End Function,
+               Sub(f)
+                   Dim all As New List(Of Control)
+                   Dim pending As New Queue(Of Control)({f})
+                   Do While pending.Count > 0
+                       For Each child As Control In pending.Dequeue().Controls
+                           all.Add(child)
+                           pending.Enqueue(child)
+                       Next
+                   Loop
+                   If fileName IsNot Nothing Then all.OfType(Of ComboBox)().First(Function(c) c.Text.StartsWith("*.")).Text = fileName
+                   all.OfType(Of System.Windows.Forms.Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "OK").PerformClick()
+               End Sub)
+    End Sub
+
     Public Sub Raise(control As Control, eventMethod As String, args As EventArgs)
         control.GetType().GetMethod(eventMethod, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {args})
     End Sub
@@ -196,8 +221,8 @@ Public Module Desktop
                 If Not open.Modal Then Continue For
                 If Not waiting.ContainsKey(open) Then
                     waiting(open) = Now
-                    Seen.Add(If(open.GetType().Name = "MessageBoxForm", BoxText(open), open.GetType().Name))
                 ElseIf Now - waiting(open) > TimeSpan.FromSeconds(3) Then
+                    Seen.Add(If(open.GetType().Name = "MessageBoxForm", BoxText(open), open.GetType().Name))
                     open.Close()
                 End If
                 Continue For

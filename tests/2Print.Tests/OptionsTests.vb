@@ -121,4 +121,22 @@ Public Class OptionsTests
         Assert.Empty(Seen)
     End Sub
 
+    <Fact>
+    Public Sub ChoosersFillTheirFields()
+        CleanMachine()
+        InstalledWord()
+        Dim options = ShowOptions()
+        Dim background As String = Path.Combine(SystemDrive, "2Print", "DALVAVANBriefkopfNEU.jpg")
+        Choose(background)
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button3"), "OnClick", EventArgs.Empty)
+        Assert.Equal(background, Control(Of TextBox)(options, "TextBox1").Text)
+        Control(Of TextBox)(options, "TextBox2").Text = ""
+        Choose()
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button4"), "OnClick", EventArgs.Empty)
+        Assert.True(Directory.Exists(Control(Of TextBox)(options, "TextBox2").Text))
+        options.Close()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+    End Sub
+
 End Class
