@@ -85,7 +85,7 @@ Err_Button4_Click:
             .Title = "Vorlage auswählen"
             .ShowDialog()
             If .FileName = "" Or IsDBNull(.FileName) Then
-            ElseIf .Filter = ".html" Then
+            ElseIf .FileName = "*.html" Then
             Else
                 Me.TextBox4.Text = .FileName
             End If
@@ -120,7 +120,7 @@ Err_Button5_Click:
             .Title = "Vorlage auswählen"
             .ShowDialog()
             If .FileName = "" Or IsDBNull(.FileName) Then
-            ElseIf .Filter = ".html" Then
+            ElseIf .FileName = "*.html" Then
             Else
                 Me.TextBox5.Text = .FileName
             End If

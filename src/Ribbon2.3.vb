@@ -248,6 +248,7 @@ Partial Public Class Ribbon2
                 ' settings before loading goes on.
                 frm_Optionen.ShowDialog()
                 frm_Optionen.Activate()
+                LoadUserSettings()
                 System.Diagnostics.Process.Start("http://www.calnemex.co.at/php/2print.php")
                 ' The first start ends here, so the Google login and administrator checks run only
                 ' from the next load onward.

@@ -96,9 +96,9 @@ Public Module Desktop
 
     ''' <summary>
     ''' Answers the next file or folder dialog, once it has read its folder, with the file name (or, for a
-    ''' folder, as it is) and OK.
+    ''' folder, as it is) and OK, or with Cancel.
     ''' </summary>
-    Public Sub Choose(Optional fileName As String = Nothing)
+    Public Sub Choose(Optional fileName As String = Nothing, Optional cancel As Boolean = False)
         Dim firstSeen As Date = Date.MaxValue
         Answer(Function(f)
                    If f.GetType().Name <> "DialogForm" Then Return False
@@ -115,7 +115,7 @@ Public Module Desktop
                        Next
                    Loop
                    If fileName IsNot Nothing Then all.OfType(Of ComboBox)().First(Function(c) c.Text.StartsWith("*.")).Text = fileName
-                   all.OfType(Of System.Windows.Forms.Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "OK").PerformClick()
+                   all.OfType(Of System.Windows.Forms.Button)().First(Function(b) If(cancel, b.Text = "Cancel", b.Text = "Open" OrElse b.Text = "OK")).PerformClick()
                End Sub)
     End Sub
 
@@ -228,6 +228,8 @@ Public Module Desktop
                 Continue For
             End If
             answers.Remove(answer)
+            ' A dialog such as a file dialog comes back as the same form the next time it is shown.
+            waiting.Remove(open)
             answer.Value.Invoke(open)
             Exit For
         Next

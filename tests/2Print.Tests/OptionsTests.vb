@@ -11,6 +11,7 @@ Public Class OptionsTests
     <Fact>
     Public Sub OkSavesTheSettingsThatTheRibbonAndTheDialogReadBack()
         CleanMachine()
+        Dim brochures As String() = {"Rubin", "Diamant_Titan", "Platin_Serie", "Platin_Blue"}
         Dim ribbon = InstalledWord()
         Answer(Function(f) TypeOf f Is _2Print.Optionen, Sub(f)
                                                              Control(Of TextBox)(f, "TextBox3").Text = "5"
@@ -18,6 +19,9 @@ Public Class OptionsTests
                                                              Control(Of TextBox)(f, "Username").Text = "Erika Muster"
                                                              Control(Of TextBox)(f, "RegExt_Betreff").Text = "(Projekt \d+)"
                                                              Control(Of CheckBox)(f, "CheckBox4").Checked = True
+                                                             For Each brochure As String In brochures
+                                                                 Control(Of TextBox)(f, brochure).Text = brochure & "-ID"
+                                                             Next
                                                              Control(Of System.Windows.Forms.Button)(f, "Button1").PerformClick()
                                                          End Sub)
         Answer("Die Einstellungen wurden neue gelesen", "OK")
@@ -29,6 +33,7 @@ Public Class OptionsTests
         Assert.True(Field(Of Boolean)(ribbon, "OutlookTaskRemind"))
         Assert.Equal("Erika Muster", Field(Of String)(ribbon, "UserUsername"))
         Assert.Equal(Field(Of String())(ribbon, "IgnoreMailadresses"), Split(GetSetting("2Print", "PDF", "IgnoreMailadresseStr"), ","))
+        Assert.Equal(brochures.Select(Function(b) b & "-ID"), brochures.Select(Function(b) GetSetting("2Print", "DALVAVAN_Produkte", b)))
         Dim again = ShowOptions()
         Assert.Equal("5", Control(Of TextBox)(again, "TextBox3").Text)
         Assert.Equal("Erika Muster", Control(Of TextBox)(again, "Username").Text)
@@ -134,6 +139,11 @@ Public Class OptionsTests
         Choose()
         Raise(Control(Of System.Windows.Forms.Button)(options, "Button4"), "OnClick", EventArgs.Empty)
         Assert.True(Directory.Exists(Control(Of TextBox)(options, "TextBox2").Text))
+        Dim template As String = Path.Combine(SystemDrive, "2Print", "Angebot.html")
+        Control(Of TextBox)(options, "TextBox4").Text = template
+        Choose(cancel:=True)
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button5"), "OnClick", EventArgs.Empty)
+        Assert.Equal(template, Control(Of TextBox)(options, "TextBox4").Text)
         options.Close()
         Assert.Equal(0, Unanswered)
         Assert.Empty(Seen)

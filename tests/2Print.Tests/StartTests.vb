@@ -7,15 +7,18 @@ Public Class StartTests
         Answer("Willkommen", "OK")
         Answer(Function(f) TypeOf f Is _2Print.Optionen, Sub(f)
                                                              optionsShown = True
-                                                             f.Close()
+                                                             Control(Of System.Windows.Forms.Button)(f, "Button1").PerformClick()
                                                          End Sub)
-        StartWord()
+        Dim ribbon = StartWord()
         Assert.Equal(0, Unanswered)
         Assert.True(optionsShown)
         Assert.Equal("12", GetSetting("2Print", "PDF", "DaysToRemind"))
         Assert.Equal("OK", GetSetting("2Print", "Install", "Install"))
         Assert.EndsWith("PDF_Ausgabe", GetSetting("2Print", "PDF", "OutputPath"))
         Assert.Contains("http://www.calnemex.co.at/php/2print.php", Opened("2print.php"))
+        ' The settings just confirmed hold for this session's jobs.
+        Button(ribbon, "PDF").PerformClick()
+        Assert.True(File.Exists(Path.Combine(SystemDrive, "2Print", "PDF_Ausgabe", "Angebot_4711.txtBG.pdf")))
         Assert.Empty(Seen)
     End Sub
 
