@@ -1,5 +1,7 @@
 ' Stand-in for Google's servers: OAuth 2.0 (token refresh, revoke), the userinfo profile, Gmail drafts and
-' sending, Tasks, Calendar and Drive v3 with resumable uploads, served on 127.0.0.1 at the port it is given.
+' sending, Tasks, Calendar and Drive v3 with resumable uploads, served at the port it is given under three names of
+' this machine, as Google has three servers: the APIs at 127.0.0.1, the accounts server (revoke) at localhost and
+' the profile pictures at 127.0.0.2.
 ' It keeps everything in memory and writes what it receives into the folder it is given: each draft or sent
 ' mail as its .eml, each task and event as .json, Drive's files as drive.json and the uploaded bytes.
 ' Google's consent page is not rebuilt: a token it issued stands in the add-in's token folder, as the
@@ -13,7 +15,11 @@ Public Module GoogleServer
     Public Const SharedFolder As String = "0A2PrintSharedFolder"
     Private Const Scope As String = "https://www.googleapis.com/auth/gmail.compose https://www.googleapis.com/auth/gmail.send https://www.googleapis.com/auth/tasks https://www.googleapis.com/auth/drive https://www.googleapis.com/auth/calendar https://www.googleapis.com/auth/userinfo.email https://www.googleapis.com/auth/userinfo.profile"
 
-    Private address, folder, clientId, clientSecret As String
+    Private Const ApiHost As String = "127.0.0.1"
+    Private Const AccountsHost As String = "localhost"
+    Private Const PictureHost As String = "127.0.0.2"
+
+    Private port, address, folder, clientId, clientSecret As String
     Private ReadOnly accessTokens As New HashSet(Of String)
     Private ReadOnly refreshTokens As New HashSet(Of String)
     Private ReadOnly drafts As New Dictionary(Of String, JObject)
@@ -23,11 +29,13 @@ Public Module GoogleServer
     Private counter As Integer
 
     Public Sub Main(args As String())
-        If args.Length <> 2 Then
-            Console.Error.WriteLine("usage: mono Google.exe <port> <folder>")
+        If args.Length < 2 OrElse args.Length > 3 Then
+            Console.Error.WriteLine("usage: mono Google.exe <port> <folder> [<id of the process whose end ends this one>]")
             Environment.Exit(2)
         End If
-        address = "http://127.0.0.1:" & args(0)
+        Dim owner As Diagnostics.Process = If(args.Length = 3, Diagnostics.Process.GetProcessById(CInt(args(2))), Nothing)
+        port = args(0)
+        address = "http://" & ApiHost & ":" & port
         folder = args(1)
         Directory.CreateDirectory(folder)
         Dim secret = JObject.Parse(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "client_secret.json")))("installed")
@@ -39,10 +47,15 @@ Public Module GoogleServer
             AddFile(brochure, "application/pdf", BrochureFolder)
         Next
         Dim listener As New HttpListener()
-        listener.Prefixes.Add(address & "/")
+        For Each host As String In {ApiHost, AccountsHost, PictureHost}
+            listener.Prefixes.Add("http://" & host & ":" & port & "/")
+        Next
         listener.Start()
-        Dim consent As New Threading.Timer(Sub() GrantConsent(), Nothing, 0, 300)
-        Console.WriteLine("Google stand-in listening on " & address)
+        Dim consent As New Threading.Timer(Sub()
+                                               If owner IsNot Nothing AndAlso owner.HasExited Then Environment.Exit(0)
+                                               GrantConsent()
+                                           End Sub, Nothing, 0, 300)
+        Console.WriteLine("Google stand-in: APIs at " & address & ", accounts at http://" & AccountsHost & ":" & port & ", pictures at http://" & PictureHost & ":" & port)
         Do
             Dim context As HttpListenerContext = listener.GetContext()
             Threading.ThreadPool.QueueUserWorkItem(Sub() Serve(context))
@@ -119,6 +132,7 @@ Public Module GoogleServer
     Private Function Route(request As HttpListenerRequest, body As String, bytes As Byte(), ByRef status As Integer, response As HttpListenerResponse) As Object
         Dim target As String = request.HttpMethod & " " & Uri.UnescapeDataString(request.Url.AbsolutePath)
         Dim query = request.QueryString
+        If request.Url.Host <> If(target = "POST /o/oauth2/revoke", AccountsHost, If(target = "GET /picture.png", PictureHost, ApiHost)) Then Return Fail(status, 404, "Not Found")
         Select Case True
             Case target = "POST /oauth2/v4/token"
                 Dim form = Web.HttpUtility.ParseQueryString(body)
@@ -166,7 +180,7 @@ Public Module GoogleServer
         Select Case True
             Case target = "GET /oauth2/v3/userinfo"
                 Return New JObject From {{"sub", "104711"}, {"name", "Anna Berger"}, {"given_name", "Anna"}, {"family_name", "Berger"},
-                                         {"profile", "https://plus.google.com/104711"}, {"picture", address & "/picture.png"}, {"email", "anna.berger@dalvavan.example"}}
+                                         {"profile", "https://plus.google.com/104711"}, {"picture", "http://" & PictureHost & ":" & port & "/picture.png"}, {"email", "anna.berger@dalvavan.example"}}
             Case Regex.IsMatch(target, "^POST /upload/gmail/v1/users/[^/]+/(drafts|messages/send)$")
                 Dim sent As Boolean = target.EndsWith("/send")
                 Dim message As New JObject From {{"id", NewId("m")}, {"threadId", NewId("t")}, {"labelIds", New JArray(If(sent, "SENT", "DRAFT"))}}

@@ -20,6 +20,8 @@ Public Module Desktop
 
     Public ReadOnly GoogleFolder As String = Path.Combine(Path.GetTempPath(), "2print-google-" & Process.GetCurrentProcess().Id)
     Public Const GoogleAddress As String = "http://127.0.0.1:18765"
+    Public Const GoogleAccountsAddress As String = "http://localhost:18765"
+    Public Const GooglePictureAddress As String = "http://127.0.0.2:18765"
     Private google As Process
 
     Private ReadOnly answers As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
@@ -57,21 +59,17 @@ Public Module Desktop
     End Sub
 
     ''' <summary>
-    ''' The Google stand-in runs for the whole test run; 2Print's settings point it there and hold the
-    ''' client secret that the options' sign-in picked.
+    ''' The Google stand-in runs for the whole test run (and ends with it); 2Print's settings point it there
+    ''' and hold the client secret that the options' sign-in picked.
     ''' </summary>
     Public Sub UseGoogleStandIn()
-        ' Sign-out and a failed token refresh leave their response open, each holding one of the two
-        ' connections a program gets to one server; the tests reach every Google address at one stand-in.
-        Net.ServicePointManager.DefaultConnectionLimit = 20
         If google Is Nothing Then
             Dim server As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "Google", "bin", "Debug", "net48", "Google.exe"))
-            google = Process.Start(New ProcessStartInfo("mono", """" & server & """ 18765 """ & GoogleFolder & """") With {.UseShellExecute = False})
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() google.Kill()
+            google = Process.Start(New ProcessStartInfo("mono", """" & server & """ 18765 """ & GoogleFolder & """ " & Process.GetCurrentProcess().Id) With {.UseShellExecute = False})
             For i As Integer = 1 To 100
                 Try
                     Using client As New Net.WebClient()
-                        client.DownloadData(GoogleAddress & "/picture.png")
+                        client.DownloadData(GooglePictureAddress & "/picture.png")
                     End Using
                     Exit For
                 Catch ex As Net.WebException
@@ -80,7 +78,7 @@ Public Module Desktop
             Next
         End If
         SaveSetting("2Print", "GoogleAuth", "ApiBaseUrl", GoogleAddress)
-        SaveSetting("2Print", "GoogleAuth", "AccountsBaseUrl", GoogleAddress)
+        SaveSetting("2Print", "GoogleAuth", "AccountsBaseUrl", GoogleAccountsAddress)
         File.Copy(Path.Combine(Path.GetDirectoryName(google.StartInfo.Arguments.Split(""""c)(1)), "client_secret.json"),
                   Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"), True)
     End Sub

@@ -44,6 +44,20 @@ Public Class GoogleTests
                                                           End Sub)
         Assert.Equal(Net.HttpStatusCode.Unauthorized, CType(revoked.Response, Net.HttpWebResponse).StatusCode)
         revoked.Response.Close()
+
+        ' Signing in again in the same Word brings the account back, with a new token.
+        For i As Integer = 1 To 50
+            If File.Exists(TokenFile) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        options = New _2Print.Optionen()
+        options.Show()
+        Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
+        options.Close()
+        Assert.Equal("anna.berger@dalvavan.example", GetSetting("2Print", "GoogleAuth", "UserEmail"))
+        Assert.Equal(GooglePictureAddress & "/picture.png", GetSetting("2Print", "GoogleAuth", "UserPicturePathUrl"))
+        Assert.NotEqual(signedIn, GetSetting("2Print", "GoogleAuth", "access_token"))
+        Assert.StartsWith("ya29.", GetSetting("2Print", "GoogleAuth", "access_token"))
         Assert.Empty(Seen)
     End Sub
 
@@ -115,7 +129,17 @@ Public Class GoogleTests
         Assert.True(CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime")) > Now.AddMinutes(50))
         SaveSetting("2Print", "GoogleAuth", "refresh_token", "1//unknown")
         SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(Now.AddMinutes(-5)))
-        Assert.Equal("error", _2Print.Funktionen.GetAuth_DoGoogleAuthorization())
+        ' The refused refresh leaves its response open, as it does with Google; in a domain of its own the
+        ' connection it holds is none of those the other tests get to the stand-in.
+        Dim refusal As AppDomain = AppDomain.CreateDomain("refused refresh", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        refusal.DoCallBack(AddressOf RefreshInThisDomain)
+        Assert.Equal("error", refusal.GetData("authorization"))
+        AppDomain.Unload(refusal)
+    End Sub
+
+    Private Shared Sub RefreshInThisDomain()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-AT")
+        AppDomain.CurrentDomain.SetData("authorization", _2Print.Funktionen.GetAuth_DoGoogleAuthorization())
     End Sub
 
     <Fact>
