@@ -264,6 +264,7 @@ Err_FnUserinfoCall:
             Button7.Select()
             Button8.Enabled = False
         End If
+        response.Close()
 
 Exit_LogoffFromGoogle:
         Exit Function

@@ -26,38 +26,42 @@ Public Class GoogleTests
         Assert.True(Button(ribbon, "AngebviaGoogleDrive").Enabled)
         Assert.True(Button(ribbon, "Button3").Enabled)
 
-        Dim signedIn As String = GetSetting("2Print", "GoogleAuth", "access_token")
-        options = New _2Print.Optionen()
-        options.Show()
-        Answer("Sie wurden erfolgreich abgemeldet!", "OK")
-        Raise(Control(Of System.Windows.Forms.Button)(options, "Button8"), "OnClick", EventArgs.Empty)
-        options.Close()
-        Assert.Equal(0, Unanswered)
-        For Each key In {"User", "UserEmail", "UserPicturePathUrl", "access_token", "token_type", "expires_in", "expires_in_datetime", "refresh_token", "scope", "id_token"}
-            Assert.Equal("", GetSetting("2Print", "GoogleAuth", key))
-        Next
-        Assert.Equal("false", GetSetting("2Print", "GoogleAuth", "UserLoggedIn"))
-        Dim revoked = Assert.Throws(Of Net.WebException)(Sub()
-                                                              Dim check = Net.WebRequest.Create(GoogleAddress & "/oauth2/v3/userinfo")
-                                                              check.Headers.Add("Authorization", "Bearer " & signedIn)
-                                                              check.GetResponse().Close()
-                                                          End Sub)
-        Assert.Equal(Net.HttpStatusCode.Unauthorized, CType(revoked.Response, Net.HttpWebResponse).StatusCode)
-        revoked.Response.Close()
+        ' Sign-out and sign-in again follow each other three times in the same Word; each sign-out
+        ' revokes the token and clears the account, each sign-in brings it back with a new token.
+        For round As Integer = 1 To 3
+            Dim signedIn As String = GetSetting("2Print", "GoogleAuth", "access_token")
+            options = New _2Print.Optionen()
+            options.Show()
+            Answer("Sie wurden erfolgreich abgemeldet!", "OK")
+            Raise(Control(Of System.Windows.Forms.Button)(options, "Button8"), "OnClick", EventArgs.Empty)
+            options.Close()
+            Assert.Equal(0, Unanswered)
+            For Each key In {"User", "UserEmail", "UserPicturePathUrl", "access_token", "token_type", "expires_in", "expires_in_datetime", "refresh_token", "scope", "id_token"}
+                Assert.Equal("", GetSetting("2Print", "GoogleAuth", key))
+            Next
+            Assert.Equal("false", GetSetting("2Print", "GoogleAuth", "UserLoggedIn"))
+            Dim revoked = Assert.Throws(Of Net.WebException)(Sub()
+                                                                  Dim check = Net.WebRequest.Create(GoogleAddress & "/oauth2/v3/userinfo")
+                                                                  check.Headers.Add("Authorization", "Bearer " & signedIn)
+                                                                  check.GetResponse().Close()
+                                                              End Sub)
+            Assert.Equal(Net.HttpStatusCode.Unauthorized, CType(revoked.Response, Net.HttpWebResponse).StatusCode)
+            revoked.Response.Close()
 
-        ' Signing in again in the same Word brings the account back, with a new token.
-        For i As Integer = 1 To 50
-            If File.Exists(TokenFile) Then Exit For
-            Threading.Thread.Sleep(100)
+            For i As Integer = 1 To 50
+                If File.Exists(TokenFile) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            options = New _2Print.Optionen()
+            options.Show()
+            Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
+            Assert.False(Control(Of System.Windows.Forms.Button)(options, "Button7").Enabled)
+            options.Close()
+            Assert.Equal("anna.berger@dalvavan.example", GetSetting("2Print", "GoogleAuth", "UserEmail"))
+            Assert.Equal(GooglePictureAddress & "/picture.png", GetSetting("2Print", "GoogleAuth", "UserPicturePathUrl"))
+            Assert.NotEqual(signedIn, GetSetting("2Print", "GoogleAuth", "access_token"))
+            Assert.StartsWith("ya29.", GetSetting("2Print", "GoogleAuth", "access_token"))
         Next
-        options = New _2Print.Optionen()
-        options.Show()
-        Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
-        options.Close()
-        Assert.Equal("anna.berger@dalvavan.example", GetSetting("2Print", "GoogleAuth", "UserEmail"))
-        Assert.Equal(GooglePictureAddress & "/picture.png", GetSetting("2Print", "GoogleAuth", "UserPicturePathUrl"))
-        Assert.NotEqual(signedIn, GetSetting("2Print", "GoogleAuth", "access_token"))
-        Assert.StartsWith("ya29.", GetSetting("2Print", "GoogleAuth", "access_token"))
         Assert.Empty(Seen)
     End Sub
 
