@@ -22,10 +22,10 @@ Public Module Funktionen
     Public Function IsExpired() As Boolean
         On Error GoTo Err1
 
-        ' True only once the stored expiry lies more than 60 seconds in the past. If the setting
-        ' is missing or not a date, CDate raises and the handler returns False, so no refresh is
-        ' attempted.
-        Return AddSeconds(Now, -60) > CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))
+        ' True from 60 seconds before the stored expiry on, so the token is refreshed before it runs
+        ' out during a request. If the setting is missing or not a date, CDate raises and the
+        ' handler returns False, so no refresh is attempted.
+        Return AddSeconds(Now, 60) > CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))
 
 Exit1:
         Exit Function

@@ -381,6 +381,8 @@ Err_GetAuth_DoGoogleAuthorization:
                     MsgBox("Die benötigte Datei für die Authentfizierung der App 2Print konnte nicht gefunden werden.", MsgBoxStyle.Critical)
                     Return "error"
                 End If
+            Else
+                Return "error"
             End If
         End If
 
@@ -405,7 +407,7 @@ Err_GetAuth_DoGoogleAuthorization:
         SaveSetting("2Print", "GoogleAuth", "token_type", credential.Token.TokenType)
 
         SaveSetting("2Print", "GoogleAuth", "expires_in", credential.Token.ExpiresInSeconds)
-        SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", AddSeconds(Now, credential.Token.ExpiresInSeconds))
+        SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", AddSeconds(credential.Token.IssuedUtc.ToLocalTime(), credential.Token.ExpiresInSeconds))
 
         SaveSetting("2Print", "GoogleAuth", "refresh_token", credential.Token.RefreshToken)
         SaveSetting("2Print", "GoogleAuth", "scope", credential.Token.Scope)
@@ -417,8 +419,11 @@ Exit_GetAuth_DoFirstGoogleAuthorization:
         Exit Function
 
 Err_GetAuth_DoFirstGoogleAuthorization:
-        ' Deleting the stored token makes the next attempt start from a fresh consent.
-        Kill(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
+        ' Deleting the stored token makes the next attempt start from a fresh consent. Kill raises
+        ' when no file matches, so it runs only for an existing token file.
+        If File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user") Then
+            Kill(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile) & "\AppData\Local\BribeZa\2Print\token\Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
+        End If
         GetAuth_DoFirstGoogleAuthorization = "error"
         Resume Exit_GetAuth_DoFirstGoogleAuthorization
     End Function
@@ -436,7 +441,7 @@ Err_GetAuth_DoFirstGoogleAuthorization:
         ' before it runs out during a request. If the setting is empty or cannot be read as a
         ' date, CDate raises, the handler returns False, and the stored token is used without a
         ' refresh.
-        Return Now().AddSeconds(-60) > CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))
+        Return Now().AddSeconds(60) > CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))
 
 Exit_IsExpired:
         Exit Function

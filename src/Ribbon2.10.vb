@@ -266,7 +266,7 @@ Partial Public Class Ribbon2
         ausgabe.Refresh()
         ' DoEvents keeps the progress window painting while Word finishes the PDF. The watermark
         ' step below reads that PDF, so it must not start earlier.
-        Do Until tAusgabePDF.ThreadState = Threading.ThreadState.Stopped
+        Do Until tAusgabePDF.ThreadState.HasFlag(Threading.ThreadState.Stopped)
             Application.DoEvents()
         Loop
 
@@ -339,6 +339,12 @@ Partial Public Class Ribbon2
         ' The current time is part of the name, so runs for the same customer and type get
         ' separate folders unless they fall within the same second.
         Dim strGDriveDirectoryID As String = GoogleDrive_CreateFolder(strKundenname & " - " & DocTypeTEXT & " - " & Now, CStr(GetSetting("2Print", "PDF", "GoogleDriveSharedFolderID", "")))
+        If strGDriveDirectoryID Is Nothing Then
+            ausgabe.Close()
+            Cursor.Current = Cursors.Default
+            MsgBox("Der Google Drive Ordner konnte nicht erstellt werden", MsgBoxStyle.Exclamation, "2Print")
+            Exit Sub
+        End If
 
         ausgabe.ProgressBar1.Value = 5 + 82
         ausgabe.Refresh()
@@ -359,7 +365,7 @@ Partial Public Class Ribbon2
         ausgabe.Refresh()
         ' The upload below sends the file with the background, so the watermark thread must have
         ' stopped first.
-        Do Until tAddBackground.ThreadState = Threading.ThreadState.Stopped
+        Do Until tAddBackground.ThreadState.HasFlag(Threading.ThreadState.Stopped)
             Application.DoEvents()
         Loop
 
@@ -382,9 +388,9 @@ Partial Public Class Ribbon2
         ' Google account.
         Process.Start("https://mail.google.com/mail/u/0/#drafts/" & recipientId)
 
-        ' This setting must hold a number; an empty or missing value makes CDbl throw. The same
-        ' applies to the calendar switch below.
-        If CDbl(GetSetting("2Print", "PDF", "OutlookTask", "")) = 0 Then
+        ' This setting must hold a number; a missing value reads as 0. The same applies to the
+        ' calendar switch below.
+        If CDbl(GetSetting("2Print", "PDF", "OutlookTask", "0")) = 0 Then
             '# Outlook Task Not active
         Else
 
@@ -423,7 +429,7 @@ Partial Public Class Ribbon2
             End If
 
 
-            If CDbl(GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "")) = CDbl(1) Then
+            If CDbl(GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "0")) = CDbl(1) Then
                 ausgabe.Label2.Text = "Erstelle Objekt 'Gmail' - Setze Erinnerung/Kalendereintrag"
                 ausgabe.Refresh()
 
@@ -562,13 +568,13 @@ Partial Public Class Ribbon2
 
     Public Function GoogleDrive_CreateFolder(Name As String, Optional Parents As String = "") As String
         ' Any error jumps to L1 and leaves through L0, so the function returns Nothing without a
-        ' message.
+        ' message; the callers report it.
         On Error GoTo L1
 
         Dim httpWebRequest1 As WebRequest = WebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files")
         ' For example, name "X" and parent "abc" give
         ' {"name":"X","mimeType":"application/vnd.google-apps.folder","parents":["abc"]}.
-        Dim body As String = "{""name"":""" & Name & """,""mimeType"":""application/vnd.google-apps.folder"",""parents"":[""" & Parents & """]}"
+        Dim body As String = "{""name"":" & JsonConvert.ToString(Name) & ",""mimeType"":""application/vnd.google-apps.folder"",""parents"":[""" & Parents & """]}"
         Dim bodyBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(body)
 
         httpWebRequest1.Method = "POST"
@@ -600,6 +606,9 @@ Partial Public Class Ribbon2
 L0:
         Exit Function
 L1:
+        ' An error status or a reply that does not parse leaves its response open; it is closed here.
+        TryCast(Err.GetException(), WebException)?.Response?.Close()
+        response1?.Close()
         Resume L0
     End Function
 

@@ -49,6 +49,9 @@ Partial Public Class Ribbon2
 L0:     '
         Exit Function
 L1:     '
+        ' An error status or a reply that does not parse leaves its response open; it is closed here.
+        TryCast(Err.GetException(), WebException)?.Response?.Close()
+        response?.Close()
         Resume L0
     End Function
 
@@ -98,6 +101,8 @@ L1:     '
 L0:     '
         Exit Function
 L1:     '
+        TryCast(Err.GetException(), WebException)?.Response?.Close()
+        response?.Close()
         Resume L0
     End Function
 
@@ -130,6 +135,7 @@ L1:     '
 L0:     '
         Exit Function
 L1:     '
+        TryCast(Err.GetException(), WebException)?.Response?.Close()
         MsgBox(Err.Description)
         Resume L0
     End Function

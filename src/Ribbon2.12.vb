@@ -152,9 +152,8 @@ Partial Public Class Ribbon2
                 If AdditionalDoc = "" Then
                 Else
                     If System.IO.File.Exists(AdditionalDoc) Then
-                        ' File.Copy without overwrite throws if the file already exists in the
-                        ' folder.
-                        System.IO.File.Copy(AdditionalDoc, TempDirPDFFiles & _MailEmpfaenger & "\" & Mid(AdditionalDoc, InStrRev(AdditionalDoc, "\", , CompareMethod.Text), 1000))
+                        ' A copy left in the folder by an earlier run is overwritten.
+                        System.IO.File.Copy(AdditionalDoc, TempDirPDFFiles & _MailEmpfaenger & "\" & Mid(AdditionalDoc, InStrRev(AdditionalDoc, "\", , CompareMethod.Text), 1000), True)
                     End If
                 End If
             End If
@@ -289,6 +288,12 @@ Partial Public Class Ribbon2
             ' runs for one customer get distinct folder names. The returned value serves as the
             ' folder ID for permission, link and parents.
             GoogleDrive_x_kundenmail = GoogleDrive_CreateFolder(GoogleDrive_x_kundenname & " - " & GoogleDriveFolder & " - " & Now, GetSetting("2Print", "PDF", "GoogleDriveSharedFolderID", ""))
+            If GoogleDrive_x_kundenmail Is Nothing Then
+                frm.Close()
+                Cursor.Current = Cursors.Default
+                MsgBox("Der Google Drive Ordner konnte nicht erstellt werden", MsgBoxStyle.Exclamation, "2Print")
+                Exit Sub
+            End If
             frm.ProgressBar1.Value = 87
             frm.Refresh()
             Dim GoogleDrive_FolderAddPermisson_PermissonID As String = GoogleDrive_FolderAddPermisson(GoogleDrive_x_kundenmail, "")
@@ -319,8 +324,8 @@ Partial Public Class Ribbon2
             System.Diagnostics.Process.Start("https://mail.google.com/mail/u/0/#drafts/" & GmailDraftMailID)
 
             ' GetSetting returns a string that is compared with a number, so the setting must hold
-            ' a number. An empty value cannot be converted and throws.
-            If GetSetting("2Print", "PDF", "OutlookTask") = 0 Then
+            ' a number; an unset one reads as 0.
+            If GetSetting("2Print", "PDF", "OutlookTask", "0") = 0 Then
             Else
                 ' The reminder counts from the document date, but never from a date in the past.
                 If DateOfficalDocument < Now Then
@@ -352,7 +357,7 @@ Partial Public Class Ribbon2
 
                 ' The same numeric conversion applies here. Only the value 1 selects Calendar;
                 ' anything else creates a Task.
-                If GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks") = 1 Then
+                If GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "0") = 1 Then
                     Dim rstResponseStatus As Dictionary(Of String, String) = GoogleAddCalendarEvent(GoogleDrive_x_kundenname & " - " & ReminderDate & " - " & Replace(Betreff, "Projekt ", "", , , CompareMethod.Text) & " nachrufen", Format(FollowUpDate, "yyyy-MM-dd") & "T11:00:00", Format(FollowUpDate, "yyyy-MM-dd") & "T12:00:00", "", "büro")
                     For Each fiKVP1 As KeyValuePair(Of String, String) In rstResponseStatus
                         ' The two helpers report failure under different keys: RespStatus for

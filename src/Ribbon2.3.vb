@@ -32,10 +32,10 @@ Partial Public Class Ribbon2
         Dim frm_Optionen As New Optionen
         Try
             Dim CommonProgramFilesPath As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles)
-            ' Contains matches "14." or "12." anywhere in the reported version text, not only at
-            ' the start. Version 14 needs nothing extra and falls through.
-            If System.Windows.Forms.Application.ProductVersion.Contains("14.") Then
-            ElseIf System.Windows.Forms.Application.ProductVersion.Contains("12.") Then
+            ' The major version opens the reported version text, so "14." or "12." is looked for at
+            ' its start only. Version 14 needs nothing extra and falls through.
+            If System.Windows.Forms.Application.ProductVersion.StartsWith("14.") Then
+            ElseIf System.Windows.Forms.Application.ProductVersion.StartsWith("12.") Then
                 ' Version 12 can only export PDF when this shared add-in DLL is present. Without
                 ' it both PDF buttons are disabled and the rest of the load, including defaults
                 ' and admin checks, is skipped.
@@ -57,7 +57,7 @@ Partial Public Class Ribbon2
                 PDFMail.Enabled = True
                 ErrReason += 2
             End If
-            If (GetSetting("2Print", "Install", "Install") = "OK") And (My.Application.Info.Version.ToString <= GetSetting("2Print", "Install", "Version", "")) Then
+            If (GetSetting("2Print", "Install", "Install") = "OK") And (My.Application.Info.Version <= New Version(GetSetting("2Print", "Install", "Version", "0.0"))) Then
                 LoadUserSettings()
             Else
                 ' This branch runs on first start and whenever the running version compares
@@ -248,6 +248,7 @@ Partial Public Class Ribbon2
                 ' settings before loading goes on.
                 frm_Optionen.ShowDialog()
                 frm_Optionen.Activate()
+                frm_Optionen.Dispose()
                 LoadUserSettings()
                 System.Diagnostics.Process.Start("http://www.calnemex.co.at/php/2print.php")
                 ' The first start ends here, so the Google login and administrator checks run only
@@ -297,6 +298,7 @@ Partial Public Class Ribbon2
             ' and only the options form is shown.
             MessageBox.Show("Ergänzen Sie bitte alle Optionen", "Infos", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
             frm_Optionen.ShowDialog()
+            frm_Optionen.Dispose()
         End Try
     End Sub
 

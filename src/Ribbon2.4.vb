@@ -73,7 +73,7 @@ L1:
             Dim myaddin As Microsoft.Office.Interop.Word.AddIn
 
             For Each myaddin In wdApp.AddIns
-                MsgBox(myaddin.Name.ToString)
+                Debug.Print(myaddin.Name.ToString)
             Next
 
             With wdApp.ActiveDocument
@@ -170,6 +170,8 @@ L1:
             pdfReader.Close()
 
         Catch ex As Exception
+            If outputStream IsNot Nothing Then outputStream.Close()
+            If pdfReader IsNot Nothing Then pdfReader.Close()
             Throw ex
         End Try
     End Sub
@@ -384,7 +386,7 @@ L1:
             Else
                 If tmpVerkaufer.StartsWith("Berater") Then
                     NewParts1 = Replace(tmpVerkaufer, vbTab, "")
-                    NewParts1 = Replace(tmpVerkaufer, "Berater:", "")
+                    NewParts1 = LTrim(Replace(NewParts1, "Berater:", ""))
 
                     'entfernen der Email adresse
                     NewParts1 = Replace(NewParts1, " " & PartsMail, "")
@@ -526,8 +528,9 @@ L1:
         Dim tempstr As String = Nothing
 
         ' InStr follows Option Compare Text, so "sehr" also matches. The salutation must end with
-        ' "!" within 70 characters, otherwise the length is 0 and the default is used.
-        tempstr = Mid(InputText, InStr(InputText, "Sehr") + 0, 70)
+        ' "!" within 70 characters; otherwise, or without "Sehr", the length is 0 and the default
+        ' is used.
+        If InStr(InputText, "Sehr") > 0 Then tempstr = Mid(InputText, InStr(InputText, "Sehr") + 0, 70)
         GetAnrede = Mid(tempstr, 1, InStr(tempstr, "!"))
 
         If GetAnrede = Nothing Or GetAnrede = "" Then

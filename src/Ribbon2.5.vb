@@ -204,7 +204,7 @@ Partial Public Class Ribbon2
         PDFInfo.Refresh()
         ' DoEvents keeps the progress form painting while waiting for the export thread to reach
         ' Stopped.
-        Do Until ThreadOutput.ThreadState = Threading.ThreadState.Stopped
+        Do Until ThreadOutput.ThreadState.HasFlag(Threading.ThreadState.Stopped)
             Application.DoEvents()
         Loop
 
@@ -265,7 +265,7 @@ Partial Public Class Ribbon2
         PDFInfo.Refresh()
         ' The mail is built only after the watermark thread has stopped, because the BG file is
         ' attached below.
-        Do Until ThreadBGWatermark.ThreadState = Threading.ThreadState.Stopped
+        Do Until ThreadBGWatermark.ThreadState.HasFlag(Threading.ThreadState.Stopped)
             Application.DoEvents()
         Loop
         PDFInfo.Label2.Text = "Hintergrund wurde hinzugefügt!"
@@ -283,7 +283,7 @@ Partial Public Class Ribbon2
             Dim ThreadPathString As String = JSONData.Item("message").Item("threadId")
             System.Diagnostics.Process.Start("https://mail.google.com/mail/u/0/#drafts/" & ThreadPathString)
 
-            If GetSetting("2Print", "PDF", "OutlookTask", "") = 0 Then
+            If GetSetting("2Print", "PDF", "OutlookTask", "0") = 0 Then
             Else
                 ' Reminders count from the document date, or from now if that date is already
                 ' past.
@@ -319,7 +319,7 @@ Partial Public Class Ribbon2
 
                 ' A value of 1 creates a calendar event from 11:00 to 12:00 on the reminder date.
                 ' Any other value creates a task due that day.
-                If GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "") = 1 Then
+                If GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "0") = 1 Then
                     'Add an Google Calendar Event
                     Dim GoogleCalendarEventID As Dictionary(Of String, String) = GoogleAddCalendarEvent(ContactDataName & " - " & ContantDataPhoneMobile & " - " & Replace(Betreff, "Projekt ", "", 1, -1, CompareMethod.Text) & " nachrufen", Format(EventReminderDate, "yyyy-MM-dd") & "T11:00:00", Format(EventReminderDate, "yyyy-MM-dd") & "T12:00:00", "", "büro")
                     ' Failure is signalled only by the "RespStatus" key having the value "Error".

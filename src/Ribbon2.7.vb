@@ -163,7 +163,7 @@ Partial Public Class Ribbon2
 
                     Else
                         If File.Exists(AdditionalDoc) Then
-                            File.Copy(AdditionalDoc, PathTemp & StrAddress & "\" & Mid(AdditionalDoc, InStrRev(AdditionalDoc, "\", -1, CompareMethod.Text), 1000))
+                            File.Copy(AdditionalDoc, PathTemp & StrAddress & "\" & Mid(AdditionalDoc, InStrRev(AdditionalDoc, "\", -1, CompareMethod.Text), 1000), True)
                         End If
                     End If
                 End If
@@ -336,7 +336,7 @@ Partial Public Class Ribbon2
                     '########################
                     '## Get Outlook task remiand value and create task on demand
                     '########################
-                    If GetSetting("2Print", "PDF", "OutlookTask", "") = 0 Then
+                    If GetSetting("2Print", "PDF", "OutlookTask", "0") = 0 Then
 
                     Else
                         '### Use actual datetime if the calculated datime already expired
@@ -367,7 +367,7 @@ Partial Public Class Ribbon2
                         ' ############################
 
                         '### Checks if Remaind event should be google Calender or Google Tasks
-                        If GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "") = 1 Then
+                        If GetSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks", "0") = 1 Then
                             ' The event runs from 11:00 to 12:00 on the shifted date. The title is
                             ' name, phone and the subject without "Projekt ".
                             Dim RespData As Dictionary(Of String, String) = GoogleAddCalendarEvent(KundeName & " - " & Telnummer & " - " & Replace(strBetreffPDF, "Projekt ", "", 1, -1, vbTextCompare) & " nachrufen", Format(NewCalendarDate, "yyyy-MM-dd") & "T11:00:00", Format(NewCalendarDate, "yyyy-MM-dd") & "T12:00:00", "", "büro")

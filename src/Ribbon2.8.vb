@@ -132,6 +132,8 @@ Err1:
         If Attachments.Count = 0 Then
 
             Mimetext = CreateMimeMessageMultipartNoAttachment(SendWithoutPrompt, mailto, Subject, bodytext, IIf(CCto = "", "", CCto), IIf(BCCto = "", "", BCCto), IIf(ReplyTo = "", "", ReplyTo), IIf(Keyword = "", "", Keyword))
+            ' An "ERROR n" code from the builder is returned, not posted.
+            If Mimetext.StartsWith("ERROR") Then Return Mimetext
 
             If SendWithoutPrompt Then
 
@@ -196,6 +198,7 @@ Err1:
         End If
 
         Mimetext = CreateMimeMessageMultipart(SendWithoutPrompt, mailto, Subject, bodytext, Attachments, IIf(CCto = "", "", CCto), IIf(BCCto = "", "", BCCto), IIf(ReplyTo = "", "", ReplyTo), IIf(Keyword = "", "", Keyword))
+        If Mimetext.StartsWith("ERROR") Then Return Mimetext
 
         If SendWithoutPrompt Then
 
@@ -239,7 +242,9 @@ Err1:
 Exit1:
         Exit Function
 Err1:
-        ' The error is shown to the user, and the function returns Nothing.
+        ' The error is shown to the user, and the function returns Nothing. An error status leaves
+        ' its response open; it is closed here.
+        TryCast(Err.GetException(), Net.WebException)?.Response?.Close()
         MsgBox(Err.Number & "; " & Err.Description)
         Resume Exit1
 
@@ -248,7 +253,6 @@ Err1:
         On Error GoTo Err1
 
         If Subject = "" Then Subject = "Kein Betreff gefunden (bitte Regex Betreff überprüfen) Windows Registry: 2Print/PDF/RegExt_Betreff - Funktion CreateMimeMessageMultipart"
-        Dim emailTemp As String = My.Computer.FileSystem.GetTempFileName
         Dim body As String
         Dim boundary As String
         Dim mimetext As String
@@ -258,10 +262,11 @@ Err1:
         Dim emailwithExtension As String
         Dim fromUser As String = GetSetting("2Print", "GoogleAuth", "User", "")
         Dim fromUserEmail As String = GetSetting("2Print", "GoogleAuth", "UserEmail", "")
-        Dim fromheader As String = "=?UTF-8?Q?" & QuotedPrintableEncode(fromUser, "utf-8") & "?=<" & fromUserEmail & ">"
-        ' The first nine characters of the encoded text are dropped and at most 10000 are kept.
-        ' Spaces become underscores because an encoded word may not contain spaces.
-        Subject1 = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(Subject, "utf-8"), vbCrLf, "", 1, -1, CompareMethod.Text), 10, 10000), " ", "_", 1, -1, CompareMethod.Text) & "?="
+        Dim fromheader As String = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(fromUser, "utf-8"), "=" & vbCrLf, "", 1, -1, CompareMethod.Text), 10, 10000), " ", "_", 1, -1, CompareMethod.Text) & "?=<" & fromUserEmail & ">"
+        ' The first nine characters of the encoded text (the byte-order mark) are dropped and at most
+        ' 10000 are kept, as for the sender's name above. Soft line breaks are removed and spaces
+        ' become underscores because an encoded word may not contain them.
+        Subject1 = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(Subject, "utf-8"), "=" & vbCrLf, "", 1, -1, CompareMethod.Text), 10, 10000), " ", "_", 1, -1, CompareMethod.Text) & "?="
         ' The boundary is made from the current date-time text with dots, colons and spaces
         ' removed, plus a random number from 0 to 999899.
         boundary = "====cd2Pr5650465468089079" & Replace(Replace(Replace(Now, ".", "", 1, -1, CompareMethod.Text), ":", "", 1, -1, CompareMethod.Text), " ", "", 1, -1, CompareMethod.Text) & Int(999900 * Rnd()) & "004654887778=="
@@ -365,16 +370,17 @@ Err1:
         ' with no value.
         If Keyword <> "NO_Keyword" Then
 
-            ' The second LF here is the empty line that closes the top-level headers.
-            mimetext = mimetext & "Keywords: " & Keyword & vbLf & vbLf
+            mimetext = mimetext & "Keywords: " & Keyword & vbLf
 
         End If
+        ' The empty line that closes the top-level headers.
+        mimetext = mimetext & vbLf
 
 
         mimetext = mimetext & "--" & boundary & vbLf
 
 
-        mimetext = mimetext & "Content-Type: text/html; charset=""us-utf8""" & vbLf
+        mimetext = mimetext & "Content-Type: text/html; charset=""utf-8""" & vbLf
         mimetext = mimetext & "MIME-Version: 1.0" & vbLf
         mimetext = mimetext & "Content-Transfer-Encoding: base64" & vbLf & vbLf
 
@@ -417,7 +423,7 @@ Err1:
                 Exit Function
             End If
         Next
-        mimetext = mimetext & boundary & "--"
+        mimetext = mimetext & "--" & boundary & "--"
 
         CreateMimeMessageMultipart = mimetext
 
@@ -435,7 +441,6 @@ Err1:
     Function CreateMimeMessageMultipartNoAttachment(SendWithoutPrompt As Boolean, mailto As String, Subject As String, bodytext As String, Optional CCto As String = "", Optional BCCto As String = "", Optional ReplyTo As String = "", Optional Keyword As String = "") As String
         On Error GoTo Err1
         If Subject = "" Then Subject = "Kein Betreff gefunden (bitte Regex Betreff überprüfen) Windows Registry: 2Print/PDF/RegExt_Betreff - Funktion CreateMimeMessageMultipartNoAttachment"
-        Dim emailTemp As String = My.Computer.FileSystem.GetTempFileName
         Dim body As String
         Dim boundary As String
         Dim mimetext As String
@@ -444,8 +449,8 @@ Err1:
         Dim emailwithExtension As String
         Dim fromUser As String = GetSetting("2Print", "GoogleAuth", "User", "")
         Dim fromUserEmail As String = GetSetting("2Print", "GoogleAuth", "UserEmail", "")
-        Dim fromheader As String = "=?UTF-8?Q?" & QuotedPrintableEncode(fromUser, "utf-8") & "?=<" & fromUserEmail & ">"
-        Subject1 = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(Subject, "utf-8"), vbCrLf, "", 1, -1, CompareMethod.Text), 10, 10000), " ", "_", 1, -1, CompareMethod.Text) & "?="
+        Dim fromheader As String = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(fromUser, "utf-8"), "=" & vbCrLf, "", 1, -1, CompareMethod.Text), 10, 10000), " ", "_", 1, -1, CompareMethod.Text) & "?=<" & fromUserEmail & ">"
+        Subject1 = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(Subject, "utf-8"), "=" & vbCrLf, "", 1, -1, CompareMethod.Text), 10, 10000), " ", "_", 1, -1, CompareMethod.Text) & "?="
         boundary = "====cd2Pr5650465468089079" & Replace(Replace(Replace(Now, ".", "", 1, -1, CompareMethod.Text), ":", "", 1, -1, CompareMethod.Text), " ", "", 1, -1, CompareMethod.Text) & Int(999900 * Rnd()) & "004654887778=="
         mimetext = "Content-Type: multipart/mixed; boundary=""" & boundary & """" & vbLf
         mimetext = mimetext & "MIME-Version: 1.0" & vbLf
@@ -540,14 +545,15 @@ Err1:
 
         If Keyword <> "NO_Keyword" Then
 
-            mimetext = mimetext & "Keywords: " & Keyword & vbLf & vbLf
+            mimetext = mimetext & "Keywords: " & Keyword & vbLf
 
         End If
+        mimetext = mimetext & vbLf
 
         mimetext = mimetext & "--" & boundary & vbLf
 
 
-        mimetext = mimetext & "Content-Type: text/html; charset=""us-utf8""" & vbLf
+        mimetext = mimetext & "Content-Type: text/html; charset=""utf-8""" & vbLf
         mimetext = mimetext & "MIME-Version: 1.0" & vbLf
         mimetext = mimetext & "Content-Transfer-Encoding: base64" & vbLf & vbLf
 
@@ -558,7 +564,7 @@ Err1:
 
         mimetext = mimetext & body1 & vbLf & vbLf
 
-        mimetext = mimetext & boundary & "--"
+        mimetext = mimetext & "--" & boundary & "--"
 
         Return mimetext
 

@@ -250,11 +250,12 @@ Partial Public Class Ribbon2
         If GoogleDriveAddAdditionalDoc_SearchStr4 = "" Or GoogleDriveAddAdditionalDoc_SearchStr4 = Nothing Then
         Else
 
-            ' The start and end dates are read only when search string 4 is set. Both settings
-            ' then have to hold text that converts to a Date under the current culture, because
-            ' the Date assignment converts it.
-            Dim GAddDoc4Start As Date = GetSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_StartDate", "")
-            Dim GAddDoc4End As Date = GetSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_EndDate", "")
+            ' The start and end dates are read only when search string 4 is set. A stored value
+            ' has to hold text that converts to a Date under the current culture, because the Date
+            ' assignment converts it; an unset one counts from today to seven days later, as the
+            ' options show it.
+            Dim GAddDoc4Start As Date = GetSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_StartDate", CStr(Today))
+            Dim GAddDoc4End As Date = GetSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_EndDate", CStr(DateAdd(DateInterval.Day, 7, Today)))
 
             ' Both ends of the window count. Date.Today has no time part, so a stored end date
             ' without a time still matches for that whole day. The date check runs before the text

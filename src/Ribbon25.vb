@@ -172,6 +172,11 @@ Partial Public Class Ribbon2
         wrdApp.Selection.Start = 1
         wrdApp.Selection.End = 1
         wrdApp = Nothing
+        ' The gathered values as one JSON object; the failures above return Nothing or "error".
+        GetAllDocumentInformation = JsonConvert.SerializeObject(New Dictionary(Of String, Object) From {
+            {"Kundenmail", newemailadresses}, {"currentemailadress", currentemailadress}, {"contactname", contactname},
+            {"contactphonemobil", contactphonemobil}, {"datedocument", datedocument}, {"subject", subject}, {"pathvorlage", pathvorlage},
+            {"anrede", anrede}, {"salesmanname", salesmanname}, {"salesmanmail", salesmanmail}, {"salesmanmobile", salesmanmobile}})
 ExitHere:
         Exit Function
 ErrHandler:

@@ -284,6 +284,8 @@ Err_:
 
 
         Mime_Message = CreateMimeMessageMultipart(SendWithoutPrompt, mailto, Subject, bodytext, Attachments, IIf(CCto = "", "", CCto), IIf(BCCto = "", "", BCCto), IIf(ReplyTo = "", "", ReplyTo), IIf(Keyword = "", "", Keyword))
+        ' An "ERROR n" code or Nothing from the builder is returned, not uploaded.
+        If Mime_Message Is Nothing OrElse Mime_Message.StartsWith("ERROR") Then Return Mime_Message
 
         If SendWithoutPrompt = True Then
             ' Both upload endpoints take the raw RFC 822 text. messages/send sends at once; drafts
@@ -336,17 +338,17 @@ Err_:
 
         On Error GoTo Err_
         Dim Mime_Message As String
-        Dim tempFileName As String = My.Computer.FileSystem.GetTempFileName
         Dim User As String = GetSetting("2Print", "GoogleAuth", "User", "")
         Dim UserEmail As String = GetSetting("2Print", "GoogleAuth", "UserEmail", "")
         Dim MimeFrom As String
         Dim MimeSubject As String
         Dim BoundaryString As String
 
-        MimeFrom = "=?UTF-8?Q?" & QuotedPrintableEncode(User, "utf-8") & "?=<" & UserEmail & ">"
-        ' Quoted-printable line breaks are removed and spaces become "_", as the Q encoded-word
-        ' form requires. Mid from position 10 drops the first nine characters of the encoded text.
-        MimeSubject = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(Subject, "utf-8"), vbNewLine, ""), 10, 10000), " ", "_") & "?="
+        ' Quoted-printable soft line breaks are removed and spaces become "_", as the Q encoded-word
+        ' form requires. Mid from position 10 drops the first nine characters of the encoded text,
+        ' the byte-order mark.
+        MimeFrom = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(User, "utf-8"), "=" & vbNewLine, ""), 10, 10000), " ", "_") & "?=<" & UserEmail & ">"
+        MimeSubject = "=?UTF-8?Q?" & Replace(Mid(Replace(QuotedPrintableEncode(Subject, "utf-8"), "=" & vbNewLine, ""), 10, 10000), " ", "_") & "?="
         ' Only ".", ":" and spaces are stripped from the date text, so the result depends on the
         ' culture's date format. Every part body is base64, which never contains "-", so a
         ' "--boundary" line cannot appear inside a part.
@@ -413,15 +415,15 @@ Err_:
         Mime_Message = Mime_Message & "subject: " & MimeSubject & vbNewLine
 
 
-        ' With the default empty Keyword, an empty Keywords header is written. The double newline
-        ' here ends the top-level header block; when the caller passes "NO_Keyword", no blank line
-        ' is written before the first boundary.
-        If Keyword <> "NO_Keyword" Then Mime_Message = Mime_Message & "Keywords: " & Keyword & vbNewLine & vbNewLine
+        ' With the default empty Keyword, an empty Keywords header is written. The blank line after
+        ' it ends the top-level header block, with or without the header.
+        If Keyword <> "NO_Keyword" Then Mime_Message = Mime_Message & "Keywords: " & Keyword & vbNewLine
+        Mime_Message = Mime_Message & vbNewLine
 
         'Begin BODY
         Mime_Message = Mime_Message & "--" & BoundaryString & vbNewLine
 
-        Mime_Message = Mime_Message & "Content-Type: text/html; charset=""us-utf8""" & vbNewLine
+        Mime_Message = Mime_Message & "Content-Type: text/html; charset=""utf-8""" & vbNewLine
         Mime_Message = Mime_Message & "MIME-Version: 1.0" & vbNewLine
         Mime_Message = Mime_Message & "Content-Transfer-Encoding: base64" & vbNewLine & vbNewLine
         Dim encoded_BodyText As String
@@ -606,7 +608,7 @@ Err_:
         ' GetAuth_DoGoogleAuthorization, so CDate reads it back in the same culture. If the
         ' setting is missing or cannot be converted, the handler returns False and the cached
         ' token is used.
-        Return Date.Compare(AddSeconds(Now, -60), CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))) > 0
+        Return Date.Compare(AddSeconds(Now, 60), CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime", ""))) > 0
         Exit Function
 Err_:
         Return False

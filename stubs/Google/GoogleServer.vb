@@ -218,6 +218,7 @@ Public Module GoogleServer
                 Return calendarEvent
             Case target = "POST /drive/v3/files"
                 Dim metadata = JObject.Parse(body)
+                If Not files.ContainsKey(CStr(metadata("parents")(0))) Then Return Fail(status, 404, "File not found: " & CStr(metadata("parents")(0)) & ".")
                 Return Brief(AddFile(CStr(metadata("name")), CStr(metadata("mimeType")), CStr(metadata("parents")(0))))
             Case target = "GET /drive/v3/files"
                 Dim q As String = query("q")

@@ -83,6 +83,16 @@ Public Module Desktop
                   Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json"), True)
     End Sub
 
+    ''' <summary>Runs the action with the Google stand-in, if it runs, held still: meanwhile it grants no consent.</summary>
+    Public Sub WithGoogleHeld(action As Action)
+        If google IsNot Nothing Then Process.Start(New ProcessStartInfo("kill", "-STOP " & google.Id) With {.UseShellExecute = False}).WaitForExit()
+        Try
+            action()
+        Finally
+            If google IsNot Nothing Then Process.Start(New ProcessStartInfo("kill", "-CONT " & google.Id) With {.UseShellExecute = False}).WaitForExit()
+        End Try
+    End Sub
+
     ''' <summary>Signs in to Google in the options dialog, as a user would.</summary>
     Public Sub SignIn()
         UseGoogleStandIn()

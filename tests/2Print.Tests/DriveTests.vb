@@ -28,6 +28,14 @@ Public Class DriveTests
         Dim opal As String = Drive().Single(Function(f) CStr(f("name")) = "Opal.pdf")("id").ToString()
         Assert.Equal(opal, GetSetting("2Print", "DALVAVAN_Produkte", "Opal"))
         ribbon = StartWord()
+        ' A shared folder that Drive does not know: no customer folder, so no draft either.
+        SaveSetting("2Print", "PDF", "GoogleDriveSharedFolderID", "gibt-es-nicht")
+        Answer("Der Google Drive Ordner konnte nicht erstellt werden", "OK")
+        Button(ribbon, "AngebviaGoogleDrive").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(GoogleItems("draft"))
+        SaveSetting("2Print", "PDF", "GoogleDriveSharedFolderID", "0A2PrintSharedFolder")
+        DeleteSetting("2Print", "PDF", "OutlookTask")
         Button(ribbon, "AngebviaGoogleDrive").PerformClick()
         Assert.Empty(Seen)
         Dim folder = Drive().Cast(Of JObject)().Last(Function(f) CStr(f("mimeType")) = "application/vnd.google-apps.folder")
@@ -53,12 +61,24 @@ Public Class DriveTests
         Button(ribbon, "Button4").PerformClick()
         File.Move(Path.Combine(Prepared, "Angebot_4711.txtBG.pdf"), Path.Combine(Prepared, "Angebot_4700.txtBG.pdf"))
         Invoke(ribbon, "GetDalvavanProduct_GoogleDriveFileIDstr")
+        File.WriteAllText(Path.Combine(Root, "Prospekt.pdf"), "Prospekt")
+        SaveSetting("2Print", "PDF", "AdditionalDocument", Root & "\Prospekt.pdf")
+        SaveSetting("2Print", "PDF", "GoogleDriveSharedFolderID", "gibt-es-nicht")
         ribbon = StartWord()
+        ' Without its Drive folder the run stops and keeps the prepared documents, the additional one
+        ' copied among them; the next run goes through.
+        Answer("Der Google Drive Ordner konnte nicht erstellt werden", "OK")
+        Button(ribbon, "Button3").PerformClick()
+        Assert.Equal(0, Unanswered)
+        Assert.True(File.Exists(Path.Combine(Prepared, "Angebot_4700.txtBG.pdf")))
+        Assert.True(File.Exists(Path.Combine(Prepared, "Prospekt.pdf")))
+        SaveSetting("2Print", "PDF", "GoogleDriveSharedFolderID", "0A2PrintSharedFolder")
+        DeleteSetting("2Print", "PDF", "OutlookTask")
         Button(ribbon, "Button3").PerformClick()
         Assert.Equal(0, Unanswered)
         Assert.Empty(Seen)
         Dim folder = Drive().Cast(Of JObject)().Last(Function(f) CStr(f("mimeType")) = "application/vnd.google-apps.folder")
-        Assert.Equal({"Angebot_4700.txtBG.pdf", "Opal.pdf", "VET_Innentuer.pdf"}, InFolder(CStr(folder("id"))).Select(Function(n) Path.GetFileName(n)).OrderBy(Function(n) n).ToArray())
+        Assert.Equal({"Angebot_4700.txtBG.pdf", "Opal.pdf", "Prospekt.pdf", "VET_Innentuer.pdf"}, InFolder(CStr(folder("id"))).Select(Function(n) Path.GetFileName(n)).OrderBy(Function(n) n).ToArray())
         Dim draft As String = GoogleItems("draft").Single()
         Assert.Contains("drive.google.com/drive/folders/" & CStr(folder("id")), Text.Encoding.UTF8.GetString(Convert.FromBase64String(Text.RegularExpressions.Regex.Match(draft, "base64\n\n(\S+)").Groups(1).Value)))
         Assert.False(Directory.Exists(Prepared))
@@ -72,8 +92,12 @@ Public Class DriveTests
         Dim options As New _2Print.Optionen()
         options.Show()
         Control(Of TextBox)(options, "VET").Text = Drive().Single(Function(f) CStr(f("name")) = "VET_Innentuer.pdf")("id").ToString()
+        ' A token that expired half a minute ago is refreshed first.
+        Dim expired As String = GetSetting("2Print", "GoogleAuth", "access_token")
+        SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(Now.AddSeconds(-30)))
         Answer("Die Datei ist gültig und wurde auf Google Drive gefunden!", "OK")
         Raise(Control(Of LinkLabel)(options, "LinkLabel2"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
+        Assert.NotEqual(expired, GetSetting("2Print", "GoogleAuth", "access_token"))
         Control(Of TextBox)(options, "VET").Text = "gibt-es-nicht"
         Answer("ACHTUNG: Die Datei wurde nicht auf Google Drive gefunden!", "OK")
         Raise(Control(Of LinkLabel)(options, "LinkLabel2"), "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
@@ -105,6 +129,11 @@ Public Class DriveTests
         Invoke(ribbon, "GetAdditionalProducts")
         Assert.True(Field(Of Boolean)(ribbon, "GAddDoc1"))
         Assert.False(Field(Of Boolean)(ribbon, "GAddDoc4"))
+        ' Without stored dates the window is the one the options show: from today for seven days.
+        DeleteSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_StartDate")
+        DeleteSetting("2Print", "PDF", "AdditionalDocument_GoogleDriveAddAdditionalDoc4_EndDate")
+        Invoke(ribbon, "GetAdditionalProducts")
+        Assert.True(Field(Of Boolean)(ribbon, "GAddDoc4"))
     End Sub
 
 End Class

@@ -11,10 +11,21 @@ Public Class GoogleTests
         Dim secret As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json")
         File.Move(secret, Path.Combine(Root, "client_secret.json"))
         Choose(Path.Combine(Root, "client_secret.json"))
+        ' The consent lies two hours back: its token has expired and is refreshed at once.
+        For i As Integer = 1 To 50
+            If File.Exists(TokenFile) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Dim consent = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(TokenFile))
+        consent("Issued") = Now.AddHours(-2)
+        consent("IssuedUtc") = Date.UtcNow.AddHours(-2)
+        File.WriteAllText(TokenFile, consent.ToString())
         Dim options As New _2Print.Optionen()
         options.Show()
         Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
         Assert.True(File.Exists(secret))
+        Assert.NotEqual(CStr(consent("access_token")), GetSetting("2Print", "GoogleAuth", "access_token"))
+        Assert.True(CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime")) > Now.AddMinutes(50))
         Assert.Equal("Anna Berger" & vbCrLf & "anna.berger@dalvavan.example" & vbCrLf, Control(Of Label)(options, "Label4").Text)
         Assert.False(Control(Of System.Windows.Forms.Button)(options, "Button7").Enabled)
         Assert.Equal("true", GetSetting("2Print", "GoogleAuth", "UserLoggedIn"))
@@ -66,6 +77,37 @@ Public Class GoogleTests
     End Sub
 
     <Fact>
+    Public Sub SignInThatFailsLeavesTheUserSignedOut()
+        CleanMachine()
+        InstalledWord()
+        Dim secret As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "client_secret_YOUR_CLIENT_ID.apps.googleusercontent.com.json")
+        File.WriteAllText(Path.Combine(Root, "kein_secret.json"), "{}")
+        ' No consent was ever given: the client-secret pick is cancelled, then a JSON file that is no
+        ' client secret is picked.
+        WithGoogleHeld(Sub()
+                           If File.Exists(TokenFile) Then File.Delete(TokenFile)
+                           If File.Exists(secret) Then File.Delete(secret)
+                           Dim options As New _2Print.Optionen()
+                           options.Show()
+                           Choose(cancel:=True)
+                           Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
+                           Choose(Path.Combine(Root, "kein_secret.json"))
+                           Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
+                           Assert.True(Control(Of System.Windows.Forms.Button)(options, "Button7").Enabled)
+                           options.Close()
+                       End Sub)
+        Assert.Equal("false", GetSetting("2Print", "GoogleAuth", "UserLoggedIn"))
+        Assert.Equal(0, Unanswered)
+        Assert.Empty(Seen)
+        ' The stand-in's consent stands in the token folder again for the tests that follow.
+        UseGoogleStandIn()
+        For i As Integer = 1 To 50
+            If File.Exists(TokenFile) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub MailButtonMakesAGmailDraftWithTheReminderTask()
         CleanMachine()
         Dim ribbon = InstalledWord(Document("Angebot_4711.txt", "10.12.2026", "10.12.2030"))
@@ -74,13 +116,15 @@ Public Class GoogleTests
         SaveSetting("2Print", "PDF", "Angebot_HTML_body", Path.Combine(Root, "angebot.html"))
         SaveSetting("2Print", "PDF", "OutlookTask", 1)
         Invoke(ribbon, "LoadUserSettings")
+        ' A task is the reminder unless the calendar is chosen, also where that was never stored.
+        DeleteSetting("2Print", "PDF", "UseGoogleCalendarInsteadofGoogleTasks")
         Button(ribbon, "PDFMail").PerformClick()
         Assert.Empty(Seen)
         Assert.Empty(OutlookItems("mail"))
         Dim draft As String = GoogleItems("draft").Single()
         Assert.Contains("to: max.mustermann@kunde.at;" & vbLf, draft)
         Assert.Contains("subject: =?UTF-8?Q?Angebot_Projekt_MM-4711/Upd001?=" & vbLf, draft)
-        Assert.Contains("Anna Berger?=<anna.berger@dalvavan.example>" & vbLf, draft)
+        Assert.Contains("from: =?UTF-8?Q?Anna_Berger?=<anna.berger@dalvavan.example>" & vbLf, draft)
         Assert.Contains("Content-Disposition: attachment; filename=""Angebot_4711.txtBG.pdf""", draft)
         Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<html><body><p>Sehr geehrter Herr Mustermann!</p><p>Anna Berger</p></body></html>")), draft)
         Assert.Contains("mail.google.com/mail/u/0/#drafts/t", Opened("#drafts/"))
@@ -95,6 +139,13 @@ Public Class GoogleTests
         Assert.Equal(New Date(2030, 12, 23, 11, 0, 0), calendarEvent("start")("dateTime").ToObject(Of Date)())
         Assert.Equal(New Date(2030, 12, 23, 12, 0, 0), calendarEvent("end")("dateTime").ToObject(Of Date)())
         Assert.Equal("büro", CStr(calendarEvent("location")))
+        ' A missing attachment or an invalid address ends before anything reaches Gmail.
+        Assert.Equal("ERROR 2", Invoke(ribbon, "CreateGoogleGmailEmail", False, "k@kunde.at", "x", "y", {Root & "\fehlt.pdf"}, "", "", "", ""))
+        Answer("Sie haben keine gültige E-Mail-Adresse Type: 'AN:' angegeben!", "OK")
+        Assert.Equal("ERROR 3", Invoke(ribbon, "CreateGoogleGmailEmail", True, "kein Empfänger", "x", "y", New String() {}, "", "", "", ""))
+        Assert.Equal(2, GoogleItems("draft").Length)
+        Assert.Empty(GoogleItems("sent"))
+        Assert.Equal(0, Unanswered)
         Assert.Empty(Seen)
     End Sub
 
@@ -109,6 +160,7 @@ Public Class GoogleTests
         Answer("Für den Versand vorbereitet!", "OK")
         Button(ribbon, "Button4").PerformClick()
         File.Move(Path.Combine(Prepared, "Angebot_4711.txtBG.pdf"), Path.Combine(Prepared, "Angebot_4700.txtBG.pdf"))
+        DeleteSetting("2Print", "PDF", "OutlookTask")
         Button(ribbon, "Button5").PerformClick()
         Assert.Equal(0, Unanswered)
         Assert.Empty(Seen)
@@ -131,6 +183,9 @@ Public Class GoogleTests
         Assert.NotEqual("Bearer " & stored, refreshed)
         Assert.Equal("Bearer " & GetSetting("2Print", "GoogleAuth", "access_token"), refreshed)
         Assert.True(CDate(GetSetting("2Print", "GoogleAuth", "expires_in_datetime")) > Now.AddMinutes(50))
+        ' A token that expired half a minute ago is refreshed as well.
+        SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(Now.AddSeconds(-30)))
+        Assert.NotEqual(refreshed, _2Print.Funktionen.GetAuth_DoGoogleAuthorization())
         SaveSetting("2Print", "GoogleAuth", "refresh_token", "1//unknown")
         SaveSetting("2Print", "GoogleAuth", "expires_in_datetime", CStr(Now.AddMinutes(-5)))
         ' The refused refresh leaves its response open, as it does with Google; in a domain of its own the
@@ -157,7 +212,17 @@ Public Class GoogleTests
         File.WriteAllText(second, "zwei")
         Dim mime As String = CStr(Invoke(ribbon, "CreateMimeMessageMultipart", False, "k@kunde.at", "Angebot für Größe 4", "<p>Grüße</p>", {first, second}, "", "", "", ""))
         Assert.Contains("subject: =?UTF-8?Q?Angebot_f=C3=BCr_Gr=C3=B6=C3=9Fe_4?=" & vbLf, mime)
-        Assert.Contains("J=C3=B6rg M=C3=BCller?=<", mime)
+        Assert.Contains("from: =?UTF-8?Q?J=C3=B6rg_M=C3=BCller?=<", mime)
+        Assert.Contains("Content-Type: text/html; charset=""utf-8""", mime)
+        Dim boundary As String = Text.RegularExpressions.Regex.Match(mime, "boundary=""([^""]+)""").Groups(1).Value
+        Assert.EndsWith(vbLf & "--" & boundary & "--", mime)
+        ' Without the Keywords header an empty line still ends the headers, with or without attachments.
+        For Each message As String In {CStr(Invoke(ribbon, "CreateMimeMessageMultipart", False, "k@kunde.at", "x", "y", {first}, "", "", "", "NO_Keyword")),
+                                       CStr(Invoke(ribbon, "CreateMimeMessageMultipartNoAttachment", False, "k@kunde.at", "x", "y", "", "", "", "NO_Keyword"))}
+            boundary = Text.RegularExpressions.Regex.Match(message, "boundary=""([^""]+)""").Groups(1).Value
+            Assert.Contains("subject: =?UTF-8?Q?x?=" & vbLf & vbLf & "--" & boundary & vbLf, message)
+            Assert.EndsWith(vbLf & "--" & boundary & "--", message)
+        Next
         Assert.Contains(Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("<p>Grüße</p>")), mime)
         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(mime, "Content-Disposition: attachment").Count)
         Assert.Contains("filename=""b.pdf""" & vbLf & vbLf & Convert.ToBase64String(Text.Encoding.UTF8.GetBytes("zwei")), mime)

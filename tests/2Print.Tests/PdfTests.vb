@@ -6,6 +6,8 @@ Public Class PdfTests
     Public Sub PdfButtonWritesTheDocumentOnTheBackgroundAndOpensIt()
         CleanMachine()
         Dim ribbon = InstalledWord()
+        ' Word's other add-ins are no business of the export.
+        Microsoft.Office.Interop.Word.Application.Running.AddIns.Add(New Microsoft.Office.Interop.Word.AddIn With {.Name = "SaveAsPDF"})
         Button(ribbon, "PDF").PerformClick()
         Dim output As String = Path.Combine(SystemDrive, "2Print", "PDF_Ausgabe")
         Assert.Equal({"Angebot_4711.txtBG.pdf"}, Directory.GetFiles(output).Select(Function(f) Path.GetFileName(f)).ToArray())

@@ -82,7 +82,7 @@ Public Class RibbonTests
         Assert.Equal("Auftrag", Invoke(ribbon, "GetDocType", "Auftrag/Bestellung Projekt AB1-12/Upd002"))
         Assert.Equal("unknown", Invoke(ribbon, "GetDocType", "Rechnung"))
 
-        For Each label In {"Verkäufer: ", "Berater:" & vbTab, "Ihr persönlicher Berater "}
+        For Each label In {"Verkäufer: ", "Berater:" & vbTab, "Berater: ", "Ihr persönlicher Berater "}
             Dim salesman = CType(Invoke(ribbon, "GetSalesMan", "Mit freundlichen Grüßen" & vbCr & label & "Maria Posch. 0664/9876543 mp@lorvitia.at"), Dictionary(Of String, String))
             Assert.Equal("OK", salesman("Status"))
             Assert.Equal("Maria Posch", salesman("VerkauferName"))
@@ -90,6 +90,16 @@ Public Class RibbonTests
             Assert.Equal("mp@lorvitia.at", salesman("VerkauferMail"))
         Next
         Assert.Equal("ERROR", CType(Invoke(ribbon, "GetSalesMan", "ohne Verkäufer"), Dictionary(Of String, String))("Status"))
+        Assert.Equal("Sehr geehrter Herr Mustermann!", Invoke(ribbon, "GetAnrede", offer))
+        Assert.Equal("Sehr geehrte Damen und Herren!", Invoke(ribbon, "GetAnrede", "Guten Tag, Herr Mustermann!"))
+
+        ' Everything the document tells, at once.
+        Dim info = Newtonsoft.Json.Linq.JObject.Parse(CStr(Invoke(ribbon, "GetAllDocumentInformation")))
+        Assert.Equal("max.mustermann@kunde.at;", CStr(info("Kundenmail")))
+        Assert.Equal("Max Mustermann", CStr(info("contactname")))
+        Assert.Equal("Angebot Projekt MM-4711/Upd001", CStr(info("subject")))
+        Assert.Equal("Maria Posch", CStr(info("salesmanname")))
+        Assert.Equal(New Date(2026, 12, 10), CDate(info("datedocument")))
 
         Assert.Equal("301050", Invoke(ribbon, "GetPriceConditions", offer))
         Assert.Equal("Fehler", Invoke(ribbon, "GetPriceConditions", "keine Konditionen"))
