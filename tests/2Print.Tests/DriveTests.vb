@@ -49,6 +49,7 @@ Public Class DriveTests
         Dim body As String = Text.Encoding.UTF8.GetString(Convert.FromBase64String(Text.RegularExpressions.Regex.Match(draft, "base64\n\n(\S+)").Groups(1).Value))
         Assert.Equal("<html><body><p>Sehr geehrter Herr Mustermann!</p><a href=""https://drive.google.com/drive/folders/" & CStr(folder("id")) & """>Ihr Angebot</a></body></html>", body)
         Assert.DoesNotContain("attachment", draft)
+        Assert.Contains("mail.google.com/mail/u/0/#drafts/t", Opened("#drafts/"))
         Assert.Equal({"Angebot_4711.txtBG.pdf"}, Directory.GetFiles(Path.Combine(SystemDrive, "2Print", "PDF_Ausgabe")).Select(Function(f) Path.GetFileName(f)).ToArray())
         Assert.False(Field(Of Boolean)(ribbon, "Opal"))
     End Sub
@@ -82,6 +83,7 @@ Public Class DriveTests
         Dim draft As String = GoogleItems("draft").Single()
         Assert.Contains("drive.google.com/drive/folders/" & CStr(folder("id")), Text.Encoding.UTF8.GetString(Convert.FromBase64String(Text.RegularExpressions.Regex.Match(draft, "base64\n\n(\S+)").Groups(1).Value)))
         Assert.False(Directory.Exists(Prepared))
+        Assert.Contains("mail.google.com/mail/u/0/#drafts/t", Opened("#drafts/"))
     End Sub
 
     <Fact>
