@@ -2,6 +2,14 @@ Public Class GoogleTests
 
     Private Shared ReadOnly TokenFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "AppData", "Local", "BribeZa", "2Print", "token", "Google.Apis.Auth.OAuth2.Responses.TokenResponse-user")
 
+    ''' <summary>Waits until the Google stand-in's consent stands in the token folder.</summary>
+    Private Shared Sub AwaitConsent()
+        For i As Integer = 1 To 50
+            If File.Exists(TokenFile) Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+    End Sub
+
     <Fact>
     Public Sub SignInShowsTheAccountAndEnablesDriveSignOutClearsIt()
         CleanMachine()
@@ -12,10 +20,7 @@ Public Class GoogleTests
         File.Move(secret, Path.Combine(Root, "client_secret.json"))
         Choose(Path.Combine(Root, "client_secret.json"))
         ' The consent lies two hours back: its token has expired and is refreshed at once.
-        For i As Integer = 1 To 50
-            If File.Exists(TokenFile) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        AwaitConsent()
         Dim consent = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(TokenFile))
         consent("Issued") = Now.AddHours(-2)
         consent("IssuedUtc") = Date.UtcNow.AddHours(-2)
@@ -59,10 +64,7 @@ Public Class GoogleTests
             Assert.Equal(Net.HttpStatusCode.Unauthorized, CType(revoked.Response, Net.HttpWebResponse).StatusCode)
             revoked.Response.Close()
 
-            For i As Integer = 1 To 50
-                If File.Exists(TokenFile) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
+            AwaitConsent()
             options = New _2Print.Optionen()
             options.Show()
             Raise(Control(Of System.Windows.Forms.Button)(options, "Button7"), "OnClick", EventArgs.Empty)
@@ -101,10 +103,7 @@ Public Class GoogleTests
         Assert.Empty(Seen)
         ' The stand-in's consent stands in the token folder again for the tests that follow.
         UseGoogleStandIn()
-        For i As Integer = 1 To 50
-            If File.Exists(TokenFile) Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
+        AwaitConsent()
     End Sub
 
     <Fact>

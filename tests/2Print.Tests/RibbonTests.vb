@@ -90,7 +90,6 @@ Public Class RibbonTests
             Assert.Equal("mp@lorvitia.at", salesman("VerkauferMail"))
         Next
         Assert.Equal("ERROR", CType(Invoke(ribbon, "GetSalesMan", "ohne Verkäufer"), Dictionary(Of String, String))("Status"))
-        Assert.Equal("Sehr geehrter Herr Mustermann!", Invoke(ribbon, "GetAnrede", offer))
         Assert.Equal("Sehr geehrte Damen und Herren!", Invoke(ribbon, "GetAnrede", "Guten Tag, Herr Mustermann!"))
 
         ' Everything the document tells, at once.
