@@ -1,4 +1,0 @@
-Partial Class Optionen
-    Inherits System.Windows.Forms.Form
-
-End Class
