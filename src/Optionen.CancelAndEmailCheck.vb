@@ -19,13 +19,13 @@ Partial Public Class Optionen
         ' closes sees the settings as unchanged.
         SaveSetting("2Print", "Temp", "SettingsChanged", 0)
         Me.Close()
-Exit__:
+Ende_:
         Exit Sub
 Err_:
         ' Any error, whether from writing the setting or from closing, is shown as a warning.
         ' Resume then jumps to the exit, so a failed write leaves the dialog open.
         MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        Resume Exit__
+        Resume Ende_
     End Sub
 
 End Class

@@ -6,7 +6,7 @@ Partial Public Class Optionen
     ''' missing file is counted rather than only the first.
     ''' </summary>
     Private Sub LinkLabel20_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel20.LinkClicked
-        On Error GoTo L1
+        On Error GoTo ErrHandler
 
         ' Counts the fields whose file GoogleDrive_GETFileFileExists does not confirm. For
         ' example, if 3 of the 15 are not found, the message reads "Es gibt 3 Datei(en) ...".
@@ -30,17 +30,17 @@ Partial Public Class Optionen
         If Errors > 0 Then
             MsgBox("Es gibt " & Errors & " Datei(en) die nicht gefunden wurde(n).", vbExclamation)
         End If
-L0:
+ExitHere:
         Exit Sub
-' A runtime error during any lookup shows its description and ends the check at L0. The remaining
+' A runtime error during any lookup shows its description and ends the check at ExitHere. The remaining
 ' fields are then not checked and no total is shown.
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     Private Sub LinkLabel2_LinkClicked_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         ' An empty VET field ends here without a lookup or any message.
         If VET.Text = "" Then Exit Sub
 
@@ -50,11 +50,11 @@ L1:
             MsgBox("ACHTUNG: Die Datei wurde nicht auf Google Drive gefunden!", MsgBoxStyle.Exclamation)
         End If
 
-L0:
+ExitHere:
         Exit Sub
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     ''' <summary>
@@ -119,7 +119,7 @@ L1:
     ''' value.
     ''' </summary>
     Private Sub Button11_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         With OpenFileDialog1
             .CheckFileExists = True
             .FileName = "*.pdf"
@@ -133,18 +133,18 @@ L1:
                 AdditionalDoc.Text = .FileName
             End If
         End With
-L0:
+ExitHere:
         Exit Sub
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     ''' <summary>
     ''' Same selection as Button11_Click_2, but the chosen path goes into SearchStr1GDocID.
     ''' </summary>
     Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         With OpenFileDialog1
             .CheckFileExists = True
             .FileName = "*.pdf"
@@ -158,18 +158,18 @@ L1:
                 SearchStr1GDocID.Text = .FileName
             End If
         End With
-L0:
+ExitHere:
         Exit Sub
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     ''' <summary>
     ''' Same selection as Button11_Click_2, but the chosen path goes into SearchStr2GDocID.
     ''' </summary>
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         With OpenFileDialog1
             .CheckFileExists = True
             .FileName = "*.pdf"
@@ -183,18 +183,18 @@ L1:
                 SearchStr2GDocID.Text = .FileName
             End If
         End With
-L0:
+ExitHere:
         Exit Sub
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     ''' <summary>
     ''' Same selection as Button11_Click_2, but the chosen path goes into SearchStr3GDocID.
     ''' </summary>
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         With OpenFileDialog1
             .CheckFileExists = True
             .FileName = "*.pdf"
@@ -208,18 +208,18 @@ L1:
                 SearchStr3GDocID.Text = .FileName
             End If
         End With
-L0:
+ExitHere:
         Exit Sub
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     ''' <summary>
     ''' Same selection as Button11_Click_2, but the chosen path goes into SearchStr4GDocID.
     ''' </summary>
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         With OpenFileDialog1
             .CheckFileExists = True
             .FileName = "*.pdf"
@@ -233,11 +233,11 @@ L1:
                 SearchStr4GDocID.Text = .FileName
             End If
         End With
-L0:
+ExitHere:
         Exit Sub
-L1:
+ErrHandler:
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Sub
 
     ''' <summary>

@@ -22,11 +22,11 @@ Partial Public Class Optionen
     ''' <summary>
     ''' Handles the OK button: validates the input, writes every option to the registry through
     ''' SaveSetting, closes the dialog, hands focus back to Word and finally sets the
-    ''' SettingsChanged flag. Any runtime error jumps to L1, so settings written before the error
+    ''' SettingsChanged flag. Any runtime error jumps to ErrHandler, so settings written before the error
     ''' stay saved.
     ''' </summary>
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        On Error GoTo L1
+        On Error GoTo ErrHandler
 
         ' PDF output is switched off. Button2 (No) is the default, so pressing Enter aborts before
         ' anything has been saved.
@@ -332,10 +332,10 @@ Partial Public Class Optionen
         ' The flag is written last, so it is set only when every step above has succeeded.
         SaveSetting("2Print", "Temp", "SettingsChanged", 1)
 
-L0: Exit Sub
-' Every runtime error in the method ends up here. The message shows the error text, and Resume L0
+ExitHere: Exit Sub
+' Every runtime error in the method ends up here. The message shows the error text, and Resume ExitHere
 ' clears the error and leaves the method.
-L1: MsgBox(Err.Description, MsgBoxStyle.Exclamation, Nothing)
-        Resume L0
+ErrHandler: MsgBox(Err.Description, MsgBoxStyle.Exclamation, Nothing)
+        Resume ExitHere
     End Sub
 End Class

@@ -10,9 +10,9 @@ Partial Public Class Ribbon2
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
     Function GoogleDrive_FileAddParents(GoogleDriveFileID As String, AddtoParents As String) As String
-        ' Any failure, including an HTTP error status, jumps to L1 and the function returns
+        ' Any failure, including an HTTP error status, jumps to ErrHandler and the function returns
         ' Nothing without a message, so callers must test for Nothing.
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         Dim Request As WebRequest
         Dim Uristr As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files/" & GoogleDriveFileID & "?addParents=" & AddtoParents
         Dim webPageStream As String
@@ -46,17 +46,17 @@ Partial Public Class Ribbon2
         response.Close()
 
         Return json.Item("id")
-L0:     '
+ExitHere:     '
         Exit Function
-L1:     '
+ErrHandler:     '
         ' An error status or a reply that does not parse leaves its response open; it is closed here.
         TryCast(Err.GetException(), WebException)?.Response?.Close()
         response?.Close()
-        Resume L0
+        Resume ExitHere
     End Function
 
     Public Function GoogleDrive_FolderAddPermisson(FileOrFolder As String, Optional expirationTime As String = "") As String
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         Dim Request As WebRequest
         Dim Uristr As String = GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files/" & FileOrFolder & "/permissions"
         Dim webPageStream As String
@@ -98,16 +98,16 @@ L1:     '
 
         ' On success this returns "drive#permission", not the permission ID.
         Return json.Item("kind")
-L0:     '
+ExitHere:     '
         Exit Function
-L1:     '
+ErrHandler:     '
         TryCast(Err.GetException(), WebException)?.Response?.Close()
         response?.Close()
-        Resume L0
+        Resume ExitHere
     End Function
 
     Private Function GoogleDrive_GETFileWebViewLink(FileFolderStr As String) As String
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         Dim lWeblink As String = ""
         ' Returns Nothing, not an empty string, when authorization reports "error".
         If GetAuth_DoGoogleAuthorization() = "error" Then
@@ -132,12 +132,12 @@ L1:     '
             lWeblink = Folderliste.Item("webViewLink")
         End Using
         Return lWeblink
-L0:     '
+ExitHere:     '
         Exit Function
-L1:     '
+ErrHandler:     '
         TryCast(Err.GetException(), WebException)?.Response?.Close()
         MsgBox(Err.Description)
-        Resume L0
+        Resume ExitHere
     End Function
 
 

@@ -567,9 +567,9 @@ Partial Public Class Ribbon2
         End Sub
 
     Public Function GoogleDrive_CreateFolder(Name As String, Optional Parents As String = "") As String
-        ' Any error jumps to L1 and leaves through L0, so the function returns Nothing without a
+        ' Any error jumps to ErrHandler and leaves through ExitHere, so the function returns Nothing without a
         ' message; the callers report it.
-        On Error GoTo L1
+        On Error GoTo ErrHandler
 
         Dim httpWebRequest1 As WebRequest = WebRequest.Create(GetSetting("2Print", "GoogleAuth", "ApiBaseUrl", "https://www.googleapis.com") & "/drive/v3/files")
         ' For example, name "X" and parent "abc" give
@@ -603,13 +603,13 @@ Partial Public Class Ribbon2
         ' permissions that follow.
         Return CStr(JsonResult("id"))
 
-L0:
+ExitHere:
         Exit Function
-L1:
+ErrHandler:
         ' An error status or a reply that does not parse leaves its response open; it is closed here.
         TryCast(Err.GetException(), WebException)?.Response?.Close()
         response1?.Close()
-        Resume L0
+        Resume ExitHere
     End Function
 
 

@@ -10,10 +10,10 @@ Partial Public Class Ribbon2
     Inherits Microsoft.Office.Tools.Ribbon.RibbonBase
 
     ''' <summary>
-    ''' Any error shows its message and leaves through L0, so the dialog never takes Word down.
+    ''' Any error shows its message and leaves through ExitHere, so the dialog never takes Word down.
     ''' </summary>
     Private Sub enterOptions()
-        On Error GoTo L1
+        On Error GoTo ErrHandler
 
         Dim myTypeOptionen As New Optionen
 
@@ -32,12 +32,12 @@ Partial Public Class Ribbon2
         ' This resets the flag so the next opening of the dialog starts from 0 again.
         SaveSetting("2Print", "Temp", "SettingsChanged", CStr(0))
 
-L0:
+ExitHere:
         Exit Sub
 
-L1:
+ErrHandler:
         MsgBox(Err.Description, MsgBoxStyle.Exclamation)
-        Resume L0
+        Resume ExitHere
 
     End Sub
 
@@ -276,7 +276,7 @@ L1:
     ''' </summary>
     Private Function GetSalesMan(ByVal InputText2 As String) As Dictionary(Of String, String)
 
-        On Error GoTo L1
+        On Error GoTo ErrHandler
 
         Dim tmpVerkaufer2 As New Dictionary(Of String, String)
         Dim tmpVerkaufer As String = ""
@@ -376,7 +376,7 @@ L1:
 
                 ' After the label, address and dots are removed, "First Last. 0000/1111 mail"
                 ' becomes "First Last 0000/1111": parts 0 and 1 form the name and part 2 the
-                ' number. Fewer than three parts raises an error that ends at L1.
+                ' number. Fewer than three parts raises an error that ends at ErrHandler.
                 NewParts = Split(NewParts1, " ")
 
                 VerkauferName = NewParts(0) & " " & NewParts(1)
@@ -443,10 +443,10 @@ L1:
 
         Return tmpVerkaufer2
 
-L0:
+ExitHere:
         Exit Function
 
-L1:
+ErrHandler:
         MsgBox(Err.Description)
 
         tmpVerkaufer2.Add("Status", "ERROR")
@@ -457,7 +457,7 @@ L1:
         ' This is needed because the Return above is skipped when an error jumps here.
         GetSalesMan = tmpVerkaufer2
 
-        Resume L0
+        Resume ExitHere
     End Function
 
     Private Function GetDocumentDate(ByVal InputText As String) As String

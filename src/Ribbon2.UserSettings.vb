@@ -10,10 +10,10 @@ Imports System.Web
 Partial Public Class Ribbon2
 
     Public Function LoadUserSettings() As Boolean
-        ' Any error raised by a read or an assignment below jumps to L1. Settings assigned before
+        ' Any error raised by a read or an assignment below jumps to ErrHandler. Settings assigned before
         ' the failing line keep their new values, and the later ones keep whatever they held
         ' before.
-        On Error GoTo L1
+        On Error GoTo ErrHandler
         LoadUserSettings = False
         ' Values come from the current user's VB and VBA program settings under application
         ' "2Print". A key that is missing reads as "".
@@ -94,12 +94,12 @@ Partial Public Class Ribbon2
 
         ' This line is reached only when every read above succeeded.
         Return True
-L0:
+ExitHere:
         Exit Function
-L1:
+ErrHandler:
         LoadUserSettings = False : MsgBox(Err.Description)
         ' Resume clears the error state and leaves through Exit Function, so the caller receives
         ' False.
-        Resume L0
+        Resume ExitHere
     End Function
 End Class
