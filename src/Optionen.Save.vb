@@ -30,7 +30,7 @@ Partial Public Class Optionen
 
         ' PDF output is switched off. Button2 (No) is the default, so pressing Enter aborts before
         ' anything has been saved.
-        If CheckBox1.CheckState = 0 Then
+        If CheckBox1.CheckState = CheckState.Unchecked Then
             If MessageBox.Show("Sie haben keine der beiden Funktionen aktiviert! Wenn keine der beiden Funktionen aktiviert ist kann 2Print++ nicht genutzt werden. Wollen Sie fortfahren?", "2Print++", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2, MessageBoxOptions.DefaultDesktopOnly, False) = System.Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
@@ -79,8 +79,8 @@ Partial Public Class Optionen
         ' An incomplete PDF setup does not block saving. PDF output is switched off silently and
         ' both paths are cleared. This runs after the confirmation above, so the user gets no
         ' warning here, and the adjusted state is what gets saved further down.
-        If CheckBox1.CheckState = 1 And (TextBox1.Text = "" Or TextBox2.Text = "") Then
-            CheckBox1.CheckState = 0
+        If CheckBox1.CheckState = CheckState.Checked And (TextBox1.Text = "" Or TextBox2.Text = "") Then
+            CheckBox1.CheckState = CheckState.Unchecked
             TextBox1.Text = ""
             TextBox2.Text = ""
         End If

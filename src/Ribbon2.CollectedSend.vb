@@ -35,9 +35,9 @@ Partial Public Class Ribbon2
         '###############################
         '##Abort if Background is missing
         If Not File.Exists(Background) Then
-            MessageBox.Show("Kann die Datei " & Background & " nicht finden!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(MessageBoxOptions.DefaultDesktopOnly, MessageBoxOptions))
+            MessageBox.Show("Kann die Datei " & Background & " nicht finden!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         ElseIf Not Directory.Exists(Outputpath) Then
-            MessageBox.Show("Kann den Ausgabepfad " & Outputpath & " nicht finden!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(MessageBoxOptions.DefaultDesktopOnly, MessageBoxOptions))
+            MessageBox.Show("Kann den Ausgabepfad " & Outputpath & " nicht finden!", "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         Else
             Try
                 frmProgressbar.Show()
@@ -504,7 +504,7 @@ Partial Public Class Ribbon2
                 ' written are left in place.
                 frmProgressbar.Close()
                 Cursor.Current = Cursors.Default
-                MessageBox.Show(ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, CType(MessageBoxOptions.DefaultDesktopOnly, MessageBoxOptions))
+                MessageBox.Show(ex.Message, "Fehler", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
             End Try
         End If
     End Sub

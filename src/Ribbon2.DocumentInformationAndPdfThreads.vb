@@ -189,7 +189,7 @@ ErrHandler:
     ''' Reads the PDF written by ThreadOutputPDF, so it must run after it; the watermarked copy gets
     ''' the "BG.pdf" suffix.
     ''' </summary>
-    Private Function ThreaddAddBackgroundWatermark() As Boolean
+    Private Function ThreadAddBackgroundWatermark() As Boolean
         On Error GoTo ErrHandler
         Dim wrdApp As Word.Application
 
@@ -206,7 +206,7 @@ ErrHandler:
 ExitHere:
         Exit Function
 ErrHandler:
-        ThreaddAddBackgroundWatermark = False
+        ThreadAddBackgroundWatermark = False
         MsgBox(Err.Description & "; " & Err.Number)
         Resume ExitHere
     End Function

@@ -275,7 +275,7 @@ Partial Public Class Ribbon2
 
         ' The watermark runs while the mail body is built and the folder is created. It is waited
         ' for before the draft and the upload.
-        Dim tAddBackground As New Thread(AddressOf ThreaddAddBackgroundWatermark)
+        Dim tAddBackground As New Thread(AddressOf ThreadAddBackgroundWatermark)
         tAddBackground.IsBackground = True
         tAddBackground.Start()
 

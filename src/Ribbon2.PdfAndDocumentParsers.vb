@@ -19,7 +19,7 @@ Partial Public Class Ribbon2
 
         ' Writing 0 first makes the key exist and clears any stale 1, so only a value written
         ' while the dialog is open triggers a reload.
-        SaveSetting("2Print", "Temp", "SettingsChanged", CStr(0))
+        SaveSetting("2Print", "Temp", "SettingsChanged", "0")
 
         myTypeOptionen.ShowDialog()
 
@@ -30,7 +30,7 @@ Partial Public Class Ribbon2
         End If
 
         ' This resets the flag so the next opening of the dialog starts from 0 again.
-        SaveSetting("2Print", "Temp", "SettingsChanged", CStr(0))
+        SaveSetting("2Print", "Temp", "SettingsChanged", "0")
 
 ExitHere:
         Exit Sub

@@ -212,7 +212,7 @@ Partial Public Class Ribbon2
         'Add Background Watermark
         PDFInfo.Label2.Text = "Ausgegebenes PDF-Dokument wird mit Hintergrund versehen"
         PDFInfo.Refresh()
-        Dim ThreadBGWatermark As New Threading.Thread(AddressOf ThreaddAddBackgroundWatermark)
+        Dim ThreadBGWatermark As New Threading.Thread(AddressOf ThreadAddBackgroundWatermark)
         ThreadBGWatermark.IsBackground = True
         ThreadBGWatermark.Start()
 
